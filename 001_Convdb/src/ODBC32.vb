@@ -1,0 +1,203 @@
+Option Strict Off
+Option Explicit On
+Imports System.Runtime.InteropServices
+Imports System.Text
+
+''' <summary>
+''' The ODBC API as the programs call it (odbc32.dll; Mono maps it to unixODBC's libodbc.so.2).
+''' The callers keep every handle in a 32-bit Integer, while the driver manager's handles are
+''' pointers, so each handle is given a small Integer number here and looked up on each call
+''' (0 stays the null handle). Character buffers come back as the text up to the terminating NUL.
+''' </summary>
+Public Class ODBC32
+
+	Public Const SQL_SUCCESS As Short = 0
+	Public Const SQL_SUCCESS_WITH_INFO As Short = 1
+	Public Const SQL_NO_DATA As Short = 100
+	Public Const SQL_NO_DATA_FOUND As Short = 100
+	Public Const SQL_ERROR As Short = -1
+	Public Const SQL_INVALID_HANDLE As Short = -2
+	Public Const SQL_NTS As Integer = -3
+	Public Const SQL_CLOSE As Short = 0
+	Public Const SQL_DROP As Short = 1
+	Public Const SQL_C_CHAR As Short = 1
+	Public Const SQL_DRIVER_NOPROMPT As Short = 0
+	Public Const SQL_DRIVER_COMPLETE As Short = 1
+	Public Const SQL_TXN_ISOLATION As Short = 108
+	Public Const SQL_NUMERIC As Short = 2
+	Public Const SQL_DECIMAL As Short = 3
+	Public Const SQL_INTEGER As Short = 4
+	Public Const SQL_SMALLINT As Short = 5
+	Public Const SQL_FLOAT As Short = 6
+	Public Const SQL_DOUBLE As Short = 8
+	Public Const SQL_TIMESTAMP As Short = 11
+
+	Public Enum RETCODE As Short
+		SQL_SUCCESS = 0
+		SQL_SUCCESS_WITH_INFO = 1
+		SQL_NO_DATA = 100
+		SQL_ERROR = -1
+		SQL_INVALID_HANDLE = -2
+	End Enum
+
+	Public Enum STMT As Short
+		SQL_CLOSE = 0
+		SQL_DROP = 1
+		SQL_UNBIND = 2
+		SQL_RESET_PARAMS = 3
+	End Enum
+
+	Public Enum SQL_USE_OPT As Short
+		SQL_CLOSE = 0
+		SQL_DROP = 1
+		SQL_UNBIND = 2
+		SQL_RESET_PARAMS = 3
+	End Enum
+
+	Private Declare Ansi Function NativeAllocEnv Lib "odbc32.dll" Alias "SQLAllocEnv" (ByRef henv As IntPtr) As Short
+	Private Declare Ansi Function NativeAllocConnect Lib "odbc32.dll" Alias "SQLAllocConnect" (ByVal henv As IntPtr, ByRef hdbc As IntPtr) As Short
+	Private Declare Ansi Function NativeAllocStmt Lib "odbc32.dll" Alias "SQLAllocStmt" (ByVal hdbc As IntPtr, ByRef hstmt As IntPtr) As Short
+	Private Declare Ansi Function NativeSetConnectOption Lib "odbc32.dll" Alias "SQLSetConnectOption" (ByVal hdbc As IntPtr, ByVal fOption As UShort, ByVal vParam As IntPtr) As Short
+	Private Declare Ansi Function NativeDriverConnect Lib "odbc32.dll" Alias "SQLDriverConnect" (ByVal hdbc As IntPtr, ByVal hwnd As IntPtr, ByVal szConnStrIn As Byte(), ByVal cbConnStrIn As Short, ByVal szConnStrOut As Byte(), ByVal cbConnStrOutMax As Short, ByRef pcbConnStrOut As Short, ByVal fDriverCompletion As UShort) As Short
+	Private Declare Ansi Function NativeExecDirect Lib "odbc32.dll" Alias "SQLExecDirect" (ByVal hstmt As IntPtr, ByVal szSqlStr As Byte(), ByVal cbSqlStr As Integer) As Short
+	Private Declare Ansi Function NativeFetch Lib "odbc32.dll" Alias "SQLFetch" (ByVal hstmt As IntPtr) As Short
+	Private Declare Ansi Function NativeMoreResults Lib "odbc32.dll" Alias "SQLMoreResults" (ByVal hstmt As IntPtr) As Short
+	Private Declare Ansi Function NativeGetData Lib "odbc32.dll" Alias "SQLGetData" (ByVal hstmt As IntPtr, ByVal icol As UShort, ByVal fCType As Short, ByVal rgbValue As Byte(), ByVal cbValueMax As IntPtr, ByRef pcbValue As IntPtr) As Short
+	Private Declare Ansi Function NativeDescribeCol Lib "odbc32.dll" Alias "SQLDescribeCol" (ByVal hstmt As IntPtr, ByVal icol As UShort, ByVal szColName As Byte(), ByVal cbColNameMax As Short, ByRef pcbColName As Short, ByRef pfSqlType As Short, ByRef pcbColDef As IntPtr, ByRef pibScale As Short, ByRef pfNullable As Short) As Short
+	Private Declare Ansi Function NativeGetInfo Lib "odbc32.dll" Alias "SQLGetInfo" (ByVal hdbc As IntPtr, ByVal fInfoType As UShort, ByVal rgbInfoValue As Byte(), ByVal cbInfoValueMax As Short, ByRef pcbInfoValue As Short) As Short
+	Private Declare Ansi Function NativeError Lib "odbc32.dll" Alias "SQLError" (ByVal henv As IntPtr, ByVal hdbc As IntPtr, ByVal hstmt As IntPtr, ByVal szSqlState As Byte(), ByRef pfNativeError As Integer, ByVal szErrorMsg As Byte(), ByVal cbErrorMsgMax As Short, ByRef pcbErrorMsg As Short) As Short
+	Private Declare Ansi Function NativeFreeStmt Lib "odbc32.dll" Alias "SQLFreeStmt" (ByVal hstmt As IntPtr, ByVal fOption As UShort) As Short
+	Private Declare Ansi Function NativeDisconnect Lib "odbc32.dll" Alias "SQLDisconnect" (ByVal hdbc As IntPtr) As Short
+	Private Declare Ansi Function NativeFreeConnect Lib "odbc32.dll" Alias "SQLFreeConnect" (ByVal hdbc As IntPtr) As Short
+	Private Declare Ansi Function NativeFreeEnv Lib "odbc32.dll" Alias "SQLFreeEnv" (ByVal henv As IntPtr) As Short
+
+	' Handle number -> driver manager handle; number 0 is the null handle.
+	Private Shared ReadOnly HandleTable As New Dictionary(Of Integer, IntPtr)
+	Private Shared NextHandle As Integer = 0
+
+	Private Shared Function AddHandle(ByVal h As IntPtr) As Integer
+		If h = IntPtr.Zero Then Return 0
+		NextHandle += 1
+		HandleTable(NextHandle) = h
+		Return NextHandle
+	End Function
+
+	Private Shared Function H(ByVal number As Integer) As IntPtr
+		Dim p As IntPtr
+		If HandleTable.TryGetValue(number, p) Then Return p
+		Return IntPtr.Zero
+	End Function
+
+	Private Shared Function Succeeded(ByVal rc As Short) As Boolean
+		Return rc = SQL_SUCCESS Or rc = SQL_SUCCESS_WITH_INFO
+	End Function
+
+	Private Shared Function Bytes(ByVal s As String) As Byte()
+		Return Encoding.UTF8.GetBytes(If(s, "") & vbNullChar)
+	End Function
+
+	' The text of a NUL-terminated buffer.
+	Private Shared Function Text(ByVal buffer As Byte()) As String
+		Dim n As Integer = Array.IndexOf(buffer, CByte(0))
+		If n < 0 Then n = buffer.Length
+		Return Encoding.UTF8.GetString(buffer, 0, n)
+	End Function
+
+	Public Shared Function SQLAllocEnv(ByRef henv As Integer) As Short
+		Dim p As IntPtr
+		SQLAllocEnv = NativeAllocEnv(p)
+		henv = AddHandle(p)
+	End Function
+
+	Public Shared Function SQLAllocConnect(ByVal henv As Integer, ByRef hdbc As Integer) As Short
+		Dim p As IntPtr
+		SQLAllocConnect = NativeAllocConnect(H(henv), p)
+		hdbc = AddHandle(p)
+	End Function
+
+	Public Shared Function SQLAllocStmt(ByVal hdbc As Integer, ByRef hstmt As Integer) As Short
+		Dim p As IntPtr
+		SQLAllocStmt = NativeAllocStmt(H(hdbc), p)
+		hstmt = AddHandle(p)
+	End Function
+
+	Public Shared Function SQLSetConnectnumOption(ByVal hdbc As Integer, ByVal fOption As Short, ByVal vParam As Integer) As Short
+		Return NativeSetConnectOption(H(hdbc), CUShort(fOption), New IntPtr(vParam))
+	End Function
+
+	Public Shared Function SQLDriverConnect(ByVal hdbc As Integer, ByVal hwnd As Integer, ByVal szConnStrIn As String, ByVal cbConnStrIn As Short, ByRef szConnStrOut As String, ByVal cbConnStrOutMax As Short, ByRef pcbConnStrOut As Short, ByVal fDriverCompletion As Short) As Short
+		Dim outBuffer(Math.Max(CInt(cbConnStrOutMax), 1) - 1) As Byte
+		Dim input As String = RTrim(If(szConnStrIn, ""))
+		SQLDriverConnect = NativeDriverConnect(H(hdbc), New IntPtr(hwnd), Bytes(input), SQL_NTS, outBuffer, CShort(outBuffer.Length), pcbConnStrOut, CUShort(fDriverCompletion))
+		If Succeeded(SQLDriverConnect) Then szConnStrOut = Text(outBuffer)
+	End Function
+
+	Public Shared Function SQLExecDirect(ByVal hstmt As Integer, ByVal szSqlStr As String, ByVal cbSqlStr As Integer) As Short
+		Return NativeExecDirect(H(hstmt), Bytes(szSqlStr), SQL_NTS)
+	End Function
+
+	Public Shared Function SQLFetch(ByVal hstmt As Integer) As Short
+		Return NativeFetch(H(hstmt))
+	End Function
+
+	Public Shared Function SQLMoreResults(ByVal hstmt As Integer) As Short
+		Return NativeMoreResults(H(hstmt))
+	End Function
+
+	Public Shared Function SQLGetData(ByVal hstmt As Integer, ByVal icol As Integer, ByVal fCType As Short, ByRef rgbValue As String, ByVal cbValueMax As Integer, ByRef pcbValue As Integer) As Short
+		Dim buffer(Math.Max(cbValueMax, 1) - 1) As Byte
+		Dim indicator As IntPtr
+		SQLGetData = NativeGetData(H(hstmt), CUShort(icol), fCType, buffer, New IntPtr(buffer.Length), indicator)
+		If Succeeded(SQLGetData) Then
+			pcbValue = CInt(indicator.ToInt64())
+			rgbValue = If(pcbValue < 0, "", Text(buffer))
+		End If
+	End Function
+
+	Public Shared Function SQLDescribeCol(ByVal hstmt As Integer, ByVal icol As Integer, ByRef szColName As String, ByVal cbColNameMax As Integer, ByRef pcbColName As Short, ByRef pfSqlType As Short, ByRef pcbColDef As Integer, ByRef pibScale As Short, ByRef pfNullable As Short) As Short
+		Dim buffer(Math.Max(Math.Min(cbColNameMax, Short.MaxValue), 1) - 1) As Byte
+		Dim colDef As IntPtr
+		SQLDescribeCol = NativeDescribeCol(H(hstmt), CUShort(icol), buffer, CShort(buffer.Length), pcbColName, pfSqlType, colDef, pibScale, pfNullable)
+		If Succeeded(SQLDescribeCol) Then
+			szColName = Text(buffer)
+			pcbColDef = CInt(Math.Min(colDef.ToInt64(), Integer.MaxValue))
+		End If
+	End Function
+
+	''' <summary>SQLGetInfo for the information types that answer with a string.</summary>
+	Public Shared Function SQLGetInfoString(ByVal hdbc As Integer, ByVal fInfoType As Short, ByRef rgbInfoValue As String, ByVal cbInfoValueMax As Short, ByRef pcbInfoValue As Short) As Short
+		Dim buffer(Math.Max(CInt(cbInfoValueMax), 1) - 1) As Byte
+		SQLGetInfoString = NativeGetInfo(H(hdbc), CUShort(fInfoType), buffer, CShort(buffer.Length), pcbInfoValue)
+		If Succeeded(SQLGetInfoString) Then rgbInfoValue = Text(buffer)
+	End Function
+
+	Public Shared Function SQLError(ByVal henv As Integer, ByVal hdbc As Integer, ByVal hstmt As Integer, ByRef szSqlState As String, ByRef pfNativeError As Integer, ByRef szErrorMsg As String, ByVal cbErrorMsgMax As Short, ByRef pcbErrorMsg As Short) As Short
+		Dim state(5) As Byte
+		Dim message(Math.Max(CInt(cbErrorMsgMax), 1) - 1) As Byte
+		SQLError = NativeError(H(henv), H(hdbc), H(hstmt), state, pfNativeError, message, CShort(message.Length), pcbErrorMsg)
+		If Succeeded(SQLError) Then
+			szSqlState = Text(state)
+			szErrorMsg = Text(message)
+			pcbErrorMsg = CShort(Math.Min(CInt(pcbErrorMsg), szErrorMsg.Length))
+		End If
+	End Function
+
+	Public Shared Function SQLFreeStmt(ByVal hstmt As Integer, ByVal fOption As Short) As Short
+		SQLFreeStmt = NativeFreeStmt(H(hstmt), CUShort(fOption))
+		If fOption = SQL_DROP And Succeeded(SQLFreeStmt) Then HandleTable.Remove(hstmt)
+	End Function
+
+	Public Shared Function SQLDisconnect(ByVal hdbc As Integer) As Short
+		Return NativeDisconnect(H(hdbc))
+	End Function
+
+	Public Shared Function SQLFreeConnect(ByVal hdbc As Integer) As Short
+		SQLFreeConnect = NativeFreeConnect(H(hdbc))
+		If Succeeded(SQLFreeConnect) Then HandleTable.Remove(hdbc)
+	End Function
+
+	Public Shared Function SQLFreeEnv(ByVal henv As Integer) As Short
+		SQLFreeEnv = NativeFreeEnv(H(henv))
+		If Succeeded(SQLFreeEnv) Then HandleTable.Remove(henv)
+	End Function
+End Class
