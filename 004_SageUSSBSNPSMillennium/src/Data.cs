@@ -93,20 +93,17 @@ namespace Sage.US.SBS.NPS.Millennium
             try
             {
                 data = getAutoUpdateInfo(protocol);
-                IsSuccessful = true;
-            }
-            catch (Exception ex)
-            {
-                throw new Exception("Plugin.getInfo() failed: " + ex.Message, ex);
-            }
-            finally
-            {
                 if (!String.IsNullOrEmpty(data))
                 {
                     VersionId = data.Split('\t').GetValue(0).ToString().Trim();
                     SerialNumber = data.Split('\t').GetValue(1).ToString().Trim();
                     IsInstalled = true;
                 }
+                IsSuccessful = true;
+            }
+            catch (Exception ex)
+            {
+                throw new Exception("Plugin.getInfo() failed: " + ex.Message, ex);
             }
             return IsSuccessful;
         }

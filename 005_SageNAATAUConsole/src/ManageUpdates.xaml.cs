@@ -141,6 +141,7 @@ namespace Sage.NA.AT_AU.Console
         private bool InvoiceStatusDisplayed;
         private bool checkingforupdates;
         private Dictionary<int, LogInfo> downloadProgress;
+        private readonly HashSet<int> finishedDownloads = new HashSet<int>();
 
         private BindingList<BindingProduct> productList = new BindingList<BindingProduct>();
 
@@ -263,6 +264,8 @@ namespace Sage.NA.AT_AU.Console
             }
 
 
+            progressBarEdit.Maximum = 0;
+            progressBarEdit.Value = 0;
             bool bupdatesrequired = false;
             timedout = false;
             foreach (BindingProduct p in productList)
@@ -290,7 +293,7 @@ namespace Sage.NA.AT_AU.Console
                     this.pluginManager.updateManager.DownloadUpdate(p, ref downloadProgress, false, 1);
                 }
             }
-            while ((downloadcomplete == false) && timedout == false)
+            while ((downloadcomplete == false) && timedout == false && downloadProgress.Count > 0)
             {
                 DispatcherHelper.DoEvents();
             }
@@ -303,7 +306,7 @@ namespace Sage.NA.AT_AU.Console
                 unzipcomplete = true;
                 foreach (int key in downloadProgress.Keys)
                 {
-                    unzipcomplete = downloadProgress[key].UnzipComplete && unzipcomplete;
+                    unzipcomplete = (downloadProgress[key].UnzipComplete || !downloadProgress[key].DownloadComplete) && unzipcomplete;
                 }
                 DispatcherHelper.DoEvents();
             }
@@ -319,6 +322,7 @@ namespace Sage.NA.AT_AU.Console
                 downloadProgress = null;
                 unzipcomplete = false;
                 downloadcomplete = false;
+                finishedDownloads.Clear();
             }
             UpdateGridData();
             MyOutput.LogEnd(ReflectionUtil.current_method_name, "");
@@ -364,7 +368,7 @@ namespace Sage.NA.AT_AU.Console
                     pluginManager.updateManager.DownloadUpdate(p, ref downloadProgress, false, 1);
                 }
             }
-            while ((downloadcomplete == false) && timedout == false)
+            while ((downloadcomplete == false) && timedout == false && downloadProgress.Count > 0)
             {
                 DispatcherHelper.DoEvents();
             }
@@ -375,6 +379,8 @@ namespace Sage.NA.AT_AU.Console
                 HistoryStorage.RecordHistory(ref downloadProgress);
                 downloadProgress.Clear();
                 downloadProgress = null;
+                downloadcomplete = false;
+                finishedDownloads.Clear();
             }
 
             UpdateGridData();
@@ -708,7 +714,8 @@ namespace Sage.NA.AT_AU.Console
                 if (this.downloadProgress.ContainsKey(requestId))
                 {
                     this.downloadProgress[requestId].BytesRecieved = update.FileLength;
-                    this.downloadProgress[requestId].DownloadComplete = true;
+                    this.downloadProgress[requestId].DownloadComplete = success;
+                    finishedDownloads.Add(requestId);
                     long totalbytes = 0;
                     foreach (Int32 key in downloadProgress.Keys)
                     {
@@ -723,7 +730,7 @@ namespace Sage.NA.AT_AU.Console
                 this.downloadcomplete = true;
                 foreach (Int32 key in this.downloadProgress.Keys)
                 {
-                    downloadcomplete = downloadProgress[key].DownloadComplete && downloadcomplete;
+                    downloadcomplete = finishedDownloads.Contains(key) && downloadcomplete;
                 }
             }
        }

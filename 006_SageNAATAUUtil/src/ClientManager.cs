@@ -69,6 +69,7 @@ namespace Sage.NA.AT_AU.Util
                 Process[] procs = Process.GetProcessesByName("Sage.NA.AT_AU.Console");
                 foreach (Process proc in procs)
                 {
+                    if (proc.Id == Process.GetCurrentProcess().Id) continue;
                     Process proc2 = Process.GetProcessById(proc.Id);
                     proc2.CloseMainWindow();
                     proc2.WaitForExit();
@@ -277,7 +278,7 @@ namespace Sage.NA.AT_AU.Util
                             {
                                 logger.Debug("DownloadUpdate: DownloadUpdate");
                                 var syncjobid = ssdpAutoUpdateClient.DownloadUpdate(sus[l]);
-                                log.DownloadComplete = true;
+                                log.DownloadComplete = File.Exists(Path.Combine(log.DownloadPath, log.DownloadFile));
                                 if (downloadProgress != null) downloadProgress.Add(syncjobid, log);
                                 if (sauenvironment.emailnotification.IsDownloadNotify())
                                 {
@@ -375,7 +376,9 @@ namespace Sage.NA.AT_AU.Util
                                             result.DownloadFile = filename_x;
                                             loops = false;
                                         }
+                                        else System.Threading.Thread.Sleep(1);
                                     }
+                                    if (!File.Exists(filename_m) && !File.Exists(filename_x)) { logger.Error("InstallUpdates: no installer found for {0}", filename); continue; }
 
                                     if (result.Postinstallaction)
                                     {
@@ -468,7 +471,7 @@ namespace Sage.NA.AT_AU.Util
                         }
                     }
                     InstallUpdates(ref updaterslog, true, true);
-                    result = true;
+                    result = result || updaterslog.Values.Any(l => l.DownloadComplete);
                 }
             }
             catch (Exception e)

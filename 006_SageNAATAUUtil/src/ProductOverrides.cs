@@ -99,7 +99,7 @@ namespace Sage.NA.AT_AU.Util
                 return true;
             }
 
-            return true;
+            return false;
         }
         public bool ProductOverrideCodesOK()
         {

@@ -171,10 +171,10 @@ namespace Sage.NA.AT_AU.Util
 
             if (proxy.use)
             {
-                if (proxy.usedefault)
+                if (!proxy.usedefault)
                 {
                     MyOutput.Appendline(sb, "ProxyAddress", proxy.address);
-                    if (proxy.usedefaultcredentials)
+                    if (!proxy.usedefaultcredentials)
                     {
                         MyOutput.Appendline(sb, "ProxyCredentialDomain", proxy.domain);
                         MyOutput.Appendline(sb, "ProxyCredentialUsername", proxy.credentials.User);

@@ -1,0 +1,7 @@
+using System.Reflection;
+using System.Windows;
+
+[assembly: AssemblyTitle("Sage.NA.AT_AU.Console")]
+[assembly: AssemblyVersion("1.0.0.0")]
+[assembly: AssemblyFileVersion("1.0.0.0")]
+[assembly: ThemeInfo(ResourceDictionaryLocation.None, ResourceDictionaryLocation.SourceAssembly)]

@@ -1,0 +1,30 @@
+using System;
+using System.IO;
+using System.Xml.Serialization;
+
+namespace Sage.NA.AT_AU.Util
+{
+    /// <summary>
+    /// The customer's identification handed to the invoice pages (ManagedProductInfo.SID).
+    /// </summary>
+    [Serializable]
+    public class SAUData
+    {
+    }
+
+    /// <summary>
+    /// Encodes SAUData for a URL: its XML, base64 with URL-safe characters; nothing when there is no data.
+    /// </summary>
+    public class Encryptor
+    {
+        public string Encode(SAUData data)
+        {
+            if (data == null) return string.Empty;
+            using (var sw = new StringWriter())
+            {
+                new XmlSerializer(typeof(SAUData)).Serialize(sw, data);
+                return Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(sw.ToString())).TrimEnd('=').Replace('+', '-').Replace('/', '_');
+            }
+        }
+    }
+}
