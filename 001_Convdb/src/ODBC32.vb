@@ -7,7 +7,7 @@ Imports System.Text
 ''' The ODBC API as the programs call it (odbc32.dll; Mono maps it to unixODBC's libodbc.so.2).
 ''' The callers keep every handle in a 32-bit Integer, while the driver manager's handles are
 ''' pointers, so each handle is given a small Integer number here and looked up on each call
-''' (0 stays the null handle). Character buffers come back as the text up to the terminating NUL.
+''' (0 stays the null handle). Character buffers come back as a Declare's ByRef String does.
 ''' </summary>
 Public Class ODBC32
 
@@ -103,6 +103,23 @@ Public Class ODBC32
 		Return Encoding.UTF8.GetString(buffer, 0, n)
 	End Function
 
+	' A ByRef String buffer is handed on as a Declare does it: the caller's text, in room for at
+	' least cbMax bytes, and back as a string of the caller's length holding what the call wrote,
+	' with its terminating NUL, followed by the rest of the caller's text (hence StripNullStrings).
+	Private Shared Function InBuffer(ByVal s As String, ByVal cbMax As Integer) As Byte()
+		Dim textBytes As Byte() = Encoding.UTF8.GetBytes(If(s, ""))
+		Dim buffer(Math.Max(cbMax, textBytes.Length + 1) - 1) As Byte
+		textBytes.CopyTo(buffer, 0)
+		Return buffer
+	End Function
+
+	Private Shared Function OutText(ByVal buffer As Byte(), ByVal s As String) As String
+		s = If(s, "")
+		Dim written As String = Text(buffer) & vbNullChar
+		If written.Length < s.Length Then written &= s.Substring(written.Length)
+		Return written.Substring(0, s.Length)
+	End Function
+
 	Public Shared Function SQLAllocEnv(ByRef henv As Integer) As Short
 		Dim p As IntPtr
 		SQLAllocEnv = NativeAllocEnv(p)
@@ -125,11 +142,26 @@ Public Class ODBC32
 		Return NativeSetConnectOption(H(hdbc), CUShort(fOption), New IntPtr(vParam))
 	End Function
 
+	' unixODBC takes a window handle as a pointer to its ODBCINSTWND (char szUI[FILENAME_MAX]; HWND hWnd)
+	' and reads the prompt plug-in's name from it, so the caller's window is handed on in one, with
+	' szUI empty (the plug-in named by ODBCINSTUI is used).
+	Private Const FILENAME_MAX As Integer = 4096
+
+	' The connect string goes in up to its trailing blanks (a fixed-length string is padded).
 	Public Shared Function SQLDriverConnect(ByVal hdbc As Integer, ByVal hwnd As Integer, ByVal szConnStrIn As String, ByVal cbConnStrIn As Short, ByRef szConnStrOut As String, ByVal cbConnStrOutMax As Short, ByRef pcbConnStrOut As Short, ByVal fDriverCompletion As Short) As Short
-		Dim outBuffer(Math.Max(CInt(cbConnStrOutMax), 1) - 1) As Byte
-		Dim input As String = RTrim(If(szConnStrIn, ""))
-		SQLDriverConnect = NativeDriverConnect(H(hdbc), New IntPtr(hwnd), Bytes(input), SQL_NTS, outBuffer, CShort(outBuffer.Length), pcbConnStrOut, CUShort(fDriverCompletion))
-		If Succeeded(SQLDriverConnect) Then szConnStrOut = Text(outBuffer)
+		Dim outBuffer As Byte() = InBuffer(szConnStrOut, cbConnStrOutMax)
+		Dim window As IntPtr = IntPtr.Zero
+		If hwnd <> 0 Then
+			window = Marshal.AllocHGlobal(FILENAME_MAX + IntPtr.Size)
+			Marshal.Copy(New Byte(FILENAME_MAX - 1) {}, 0, window, FILENAME_MAX)
+			Marshal.WriteIntPtr(window, FILENAME_MAX, New IntPtr(hwnd))
+		End If
+		Try
+			SQLDriverConnect = NativeDriverConnect(H(hdbc), window, Bytes(RTrim(szConnStrIn)), SQL_NTS, outBuffer, cbConnStrOutMax, pcbConnStrOut, CUShort(fDriverCompletion))
+		Finally
+			If window <> IntPtr.Zero Then Marshal.FreeHGlobal(window)
+		End Try
+		szConnStrOut = OutText(outBuffer, szConnStrOut)
 	End Function
 
 	Public Shared Function SQLExecDirect(ByVal hstmt As Integer, ByVal szSqlStr As String, ByVal cbSqlStr As Integer) As Short
@@ -145,41 +177,34 @@ Public Class ODBC32
 	End Function
 
 	Public Shared Function SQLGetData(ByVal hstmt As Integer, ByVal icol As Integer, ByVal fCType As Short, ByRef rgbValue As String, ByVal cbValueMax As Integer, ByRef pcbValue As Integer) As Short
-		Dim buffer(Math.Max(cbValueMax, 1) - 1) As Byte
-		Dim indicator As IntPtr
-		SQLGetData = NativeGetData(H(hstmt), CUShort(icol), fCType, buffer, New IntPtr(buffer.Length), indicator)
-		If Succeeded(SQLGetData) Then
-			pcbValue = CInt(indicator.ToInt64())
-			rgbValue = If(pcbValue < 0, "", Text(buffer))
-		End If
+		Dim buffer As Byte() = InBuffer(rgbValue, cbValueMax)
+		Dim indicator As New IntPtr(pcbValue)
+		SQLGetData = NativeGetData(H(hstmt), CUShort(icol), fCType, buffer, New IntPtr(cbValueMax), indicator)
+		pcbValue = CInt(indicator.ToInt64())
+		rgbValue = OutText(buffer, rgbValue)
 	End Function
 
 	Public Shared Function SQLDescribeCol(ByVal hstmt As Integer, ByVal icol As Integer, ByRef szColName As String, ByVal cbColNameMax As Integer, ByRef pcbColName As Short, ByRef pfSqlType As Short, ByRef pcbColDef As Integer, ByRef pibScale As Short, ByRef pfNullable As Short) As Short
-		Dim buffer(Math.Max(Math.Min(cbColNameMax, Short.MaxValue), 1) - 1) As Byte
-		Dim colDef As IntPtr
-		SQLDescribeCol = NativeDescribeCol(H(hstmt), CUShort(icol), buffer, CShort(buffer.Length), pcbColName, pfSqlType, colDef, pibScale, pfNullable)
-		If Succeeded(SQLDescribeCol) Then
-			szColName = Text(buffer)
-			pcbColDef = CInt(Math.Min(colDef.ToInt64(), Integer.MaxValue))
-		End If
+		Dim buffer As Byte() = InBuffer(szColName, cbColNameMax)
+		Dim colDef As New IntPtr(pcbColDef)
+		SQLDescribeCol = NativeDescribeCol(H(hstmt), CUShort(icol), buffer, CShort(Math.Min(cbColNameMax, Short.MaxValue)), pcbColName, pfSqlType, colDef, pibScale, pfNullable)
+		pcbColDef = CInt(Math.Min(colDef.ToInt64(), Integer.MaxValue))
+		szColName = OutText(buffer, szColName)
 	End Function
 
 	''' <summary>SQLGetInfo for the information types that answer with a string.</summary>
 	Public Shared Function SQLGetInfoString(ByVal hdbc As Integer, ByVal fInfoType As Short, ByRef rgbInfoValue As String, ByVal cbInfoValueMax As Short, ByRef pcbInfoValue As Short) As Short
-		Dim buffer(Math.Max(CInt(cbInfoValueMax), 1) - 1) As Byte
-		SQLGetInfoString = NativeGetInfo(H(hdbc), CUShort(fInfoType), buffer, CShort(buffer.Length), pcbInfoValue)
-		If Succeeded(SQLGetInfoString) Then rgbInfoValue = Text(buffer)
+		Dim buffer As Byte() = InBuffer(rgbInfoValue, cbInfoValueMax)
+		SQLGetInfoString = NativeGetInfo(H(hdbc), CUShort(fInfoType), buffer, cbInfoValueMax, pcbInfoValue)
+		rgbInfoValue = OutText(buffer, rgbInfoValue)
 	End Function
 
 	Public Shared Function SQLError(ByVal henv As Integer, ByVal hdbc As Integer, ByVal hstmt As Integer, ByRef szSqlState As String, ByRef pfNativeError As Integer, ByRef szErrorMsg As String, ByVal cbErrorMsgMax As Short, ByRef pcbErrorMsg As Short) As Short
-		Dim state(5) As Byte
-		Dim message(Math.Max(CInt(cbErrorMsgMax), 1) - 1) As Byte
-		SQLError = NativeError(H(henv), H(hdbc), H(hstmt), state, pfNativeError, message, CShort(message.Length), pcbErrorMsg)
-		If Succeeded(SQLError) Then
-			szSqlState = Text(state)
-			szErrorMsg = Text(message)
-			pcbErrorMsg = CShort(Math.Min(CInt(pcbErrorMsg), szErrorMsg.Length))
-		End If
+		Dim state As Byte() = InBuffer(szSqlState, 6)
+		Dim message As Byte() = InBuffer(szErrorMsg, cbErrorMsgMax)
+		SQLError = NativeError(H(henv), H(hdbc), H(hstmt), state, pfNativeError, message, cbErrorMsgMax, pcbErrorMsg)
+		szSqlState = OutText(state, szSqlState)
+		szErrorMsg = OutText(message, szErrorMsg)
 	End Function
 
 	Public Shared Function SQLFreeStmt(ByVal hstmt As Integer, ByVal fOption As Short) As Short
