@@ -226,7 +226,6 @@ Partial Friend Class Form1
 	
         Dim paradox As Boolean
         Dim comparedb As String
-        Dim indexcluster As String
         paradox = True
 	
         stopprog = False
@@ -247,7 +246,7 @@ Partial Friend Class Form1
                 str_tablespdata = "tablespace " & Trim(Form1.DefInstance.Text1.Text)
                 str_tablespindex = "tablespace " & Trim(Form1.DefInstance.Text2.Text)
                 str_tablespreports = "tablespace millreports"
-                indexcluster = ""
+                str_nonclustered = ""
                 str_nocheck = " ADD ("
                 paren = ")"
                 ' For Oracle, the constraint clause is closed with a USING INDEX on the index
@@ -268,7 +267,7 @@ Partial Friend Class Form1
                 str_tablespdata = "ON [" & Trim(Form1.DefInstance.Text1.Text) & "]"
                 str_tablespindex = "ON [" & Trim(Form1.DefInstance.Text2.Text) & "]"
                 str_tablespreports = ""
-                indexcluster = "NONCLUSTERED"
+                str_nonclustered = "NONCLUSTERED"
                 paren = ""
                 paren2 = ""
                 leftparen = ""

@@ -21,6 +21,8 @@ Public Class ODBC32
 	Public Const SQL_CLOSE As Short = 0
 	Public Const SQL_DROP As Short = 1
 	Public Const SQL_C_CHAR As Short = 1
+	Public Const SQL_VARCHAR As Short = 12
+	Public Const SQL_PARAM_INPUT As Short = 1
 	Public Const SQL_DRIVER_NOPROMPT As Short = 0
 	Public Const SQL_DRIVER_COMPLETE As Short = 1
 	Public Const SQL_TXN_ISOLATION As Short = 108
@@ -66,6 +68,7 @@ Public Class ODBC32
 	Private Declare Ansi Function NativeDescribeCol Lib "odbc32.dll" Alias "SQLDescribeCol" (ByVal hstmt As IntPtr, ByVal icol As UShort, ByVal szColName As Byte(), ByVal cbColNameMax As Short, ByRef pcbColName As Short, ByRef pfSqlType As Short, ByRef pcbColDef As IntPtr, ByRef pibScale As Short, ByRef pfNullable As Short) As Short
 	Private Declare Ansi Function NativeGetInfo Lib "odbc32.dll" Alias "SQLGetInfo" (ByVal hdbc As IntPtr, ByVal fInfoType As UShort, ByVal rgbInfoValue As Byte(), ByVal cbInfoValueMax As Short, ByRef pcbInfoValue As Short) As Short
 	Private Declare Ansi Function NativeError Lib "odbc32.dll" Alias "SQLError" (ByVal henv As IntPtr, ByVal hdbc As IntPtr, ByVal hstmt As IntPtr, ByVal szSqlState As Byte(), ByRef pfNativeError As Integer, ByVal szErrorMsg As Byte(), ByVal cbErrorMsgMax As Short, ByRef pcbErrorMsg As Short) As Short
+	Private Declare Ansi Function NativeBindParameter Lib "odbc32.dll" Alias "SQLBindParameter" (ByVal hstmt As IntPtr, ByVal ipar As UShort, ByVal fParamType As Short, ByVal fCType As Short, ByVal fSqlType As Short, ByVal cbColDef As IntPtr, ByVal ibScale As Short, ByVal rgbValue As IntPtr, ByVal cbValueMax As IntPtr, ByVal pcbValue As IntPtr) As Short
 	Private Declare Ansi Function NativeFreeStmt Lib "odbc32.dll" Alias "SQLFreeStmt" (ByVal hstmt As IntPtr, ByVal fOption As UShort) As Short
 	Private Declare Ansi Function NativeDisconnect Lib "odbc32.dll" Alias "SQLDisconnect" (ByVal hdbc As IntPtr) As Short
 	Private Declare Ansi Function NativeFreeConnect Lib "odbc32.dll" Alias "SQLFreeConnect" (ByVal hdbc As IntPtr) As Short
@@ -207,8 +210,28 @@ Public Class ODBC32
 		szErrorMsg = OutText(message, szErrorMsg)
 	End Function
 
+	' A bound parameter's value and length must stay in place until the statement runs: kept per
+	' statement until its parameters are reset or it is dropped.
+	Private Shared ReadOnly ParamBuffers As New Dictionary(Of Integer, List(Of IntPtr))
+
+	''' <summary>Binds input parameter ipar (a ? in the statement) to a copy of a character value.</summary>
+	Public Shared Function SQLBindParameter(ByVal hstmt As Integer, ByVal ipar As Short, ByVal rgbValue As String) As Short
+		Dim data As Byte() = Bytes(rgbValue)
+		Dim buffer As IntPtr = Marshal.AllocHGlobal(data.Length)
+		Dim indicator As IntPtr = Marshal.AllocHGlobal(IntPtr.Size)
+		Marshal.Copy(data, 0, buffer, data.Length)
+		Marshal.WriteIntPtr(indicator, New IntPtr(SQL_NTS))
+		If Not ParamBuffers.ContainsKey(hstmt) Then ParamBuffers(hstmt) = New List(Of IntPtr)
+		ParamBuffers(hstmt).AddRange(New IntPtr() {buffer, indicator})
+		Return NativeBindParameter(H(hstmt), CUShort(ipar), SQL_PARAM_INPUT, SQL_C_CHAR, SQL_VARCHAR, New IntPtr(Math.Max(data.Length - 1, 1)), 0, buffer, New IntPtr(data.Length), indicator)
+	End Function
+
 	Public Shared Function SQLFreeStmt(ByVal hstmt As Integer, ByVal fOption As Short) As Short
 		SQLFreeStmt = NativeFreeStmt(H(hstmt), CUShort(fOption))
+		If (fOption = SQL_DROP Or fOption = SQL_USE_OPT.SQL_RESET_PARAMS) And ParamBuffers.ContainsKey(hstmt) Then
+			ParamBuffers(hstmt).ForEach(AddressOf Marshal.FreeHGlobal)
+			ParamBuffers.Remove(hstmt)
+		End If
 		If fOption = SQL_DROP And Succeeded(SQLFreeStmt) Then HandleTable.Remove(hstmt)
 	End Function
 

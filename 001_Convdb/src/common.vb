@@ -269,7 +269,7 @@ Module common
 		Dim cbvalue As Integer
 		Dim buf As String
 		
-		buf = "                                         "
+		buf = Space(256)
 		'get ready to check table
 		
 		checkforcolumn = False

@@ -1635,7 +1635,7 @@ nextnum:
             Exit Sub
         End If
         Form1.lblStatus.Text = "Gift Payment Totals "    'give a visual cue that the script is running...
-        PrintLine(fnum2, "Gift Payment Totals  start - " + Format(Now, "mmmm dd yyyy hh:mm"))
+        PrintLine(fnum2, "Gift Payment Totals  start - " + Format(Now, "MMMM dd yyyy hh:mm"))
         Form1.DefInstance.Refresh()
         Application.DoEvents()
 
@@ -1697,7 +1697,7 @@ nextnum:
                 DescribeError(ghdbc, ghstmt)
             End If
         End If
-        PrintLine(fnum2, "Gift Payment Totals  stop - " + Format(Now, "mmmm dd yyyy hh:mm"))
+        PrintLine(fnum2, "Gift Payment Totals  stop - " + Format(Now, "MMMM dd yyyy hh:mm"))
         Form1.DefInstance.Refresh()
         Application.DoEvents()
     End Sub
@@ -1713,7 +1713,7 @@ nextnum:
             Exit Sub
         End If
         Form1.lblStatus.Text = "Dues Payment Totals "    'give a visual cue that the script is running...
-        PrintLine(fnum2, "Dues Payment Totals  start - " + Format(Now, "mmmm dd yyyy hh:mm"))
+        PrintLine(fnum2, "Dues Payment Totals  start - " + Format(Now, "MMMM dd yyyy hh:mm"))
         Form1.DefInstance.Refresh()
         Application.DoEvents()
 
@@ -1767,7 +1767,7 @@ nextnum:
                 DescribeError(ghdbc, ghstmt)
             End If
         End If
-        PrintLine(fnum2, "dues Payment Totals  stop - " + Format(Now, "mmmm dd yyyy hh:mm"))
+        PrintLine(fnum2, "dues Payment Totals  stop - " + Format(Now, "MMMM dd yyyy hh:mm"))
         Form1.DefInstance.Refresh()
         Application.DoEvents()
     End Sub

@@ -20,20 +20,13 @@ Partial Friend Class Form1
       Dim logfile As String = homedir & "\log\conv2013.log"
       createtables1.logfile = logfile
       ' Append mode keeps earlier runs in the file, and the star line below separates each run.
-      FileOpen(fnum2, createtables1.logfile, OpenMode.Append)
-      If Err.Number > 0 Then
-        If Err.Number = 76 Then ' directory does not exist
-          Err.Clear()
-          MkDir(homedir & "\log")
-          If Err.Number > 0 Then
-            MsgBox(ErrorToString(Err.Number))
-            Form1.DefInstance.Close()
-          End If
-          ' The open is retried only after the directory was created for the error 76 case.
-          FileOpen(fnum2, createtables1.logfile, OpenMode.Append)
-        End If
-
-      End If
+      Try
+        FileOpen(fnum2, createtables1.logfile, OpenMode.Append)
+      Catch ex As System.IO.DirectoryNotFoundException ' error 76, directory does not exist
+        MkDir(homedir & "\log")
+        ' The open is retried only after the directory was created for the error 76 case.
+        FileOpen(fnum2, createtables1.logfile, OpenMode.Append)
+      End Try
       PrintLine(fnum2, "*************************************************")
       PrintLine(fnum2, "conv2013 start - " & Now.ToString)
 
@@ -90,7 +83,7 @@ Partial Friend Class Form1
           End If
           Select Case lstTablename.Items(index).ItemData
             Case 0, 15, 43, 44
-              result = drop_constraints(Trim(lstTablename.Items(index).ToString), "F")
+              drop_constraints(Trim(lstTablename.Items(index).ToString), "F")
           End Select
         Next index
 
@@ -109,9 +102,9 @@ Partial Friend Class Form1
         End If
 
         ' Drop corebio09, corebio22, corebio25 indexes
-        result = drop_index_new("corebio", "corebio09")
-        result = drop_index_new("corebio", "corebio22")
-        result = drop_index_new("corebio", "corebio25")
+        drop_index_new("corebio", "corebio09")
+        drop_index_new("corebio", "corebio22")
+        drop_index_new("corebio", "corebio25")
 
         For index = 0 To lstTablename.Items.Count - 1
           If stopprog = True Then
@@ -133,9 +126,9 @@ Partial Friend Class Form1
               ' Each existing constraint group is dropped before its replacement is created. The
               ' letter passed to drop_constraints pairs with the number passed to
               ' createconstraints on the next line: D with 2, then C with 1.
-              result = drop_constraints(Trim(lstTablename.Items(index).ToString), "D")
+              drop_constraints(Trim(lstTablename.Items(index).ToString), "D")
               createconstraints(lstTablename.Items(index).ItemData, 2, Trim(lstTablename.Items(index).ToString))
-              result = drop_constraints(Trim(lstTablename.Items(index).ToString), "C")
+              drop_constraints(Trim(lstTablename.Items(index).ToString), "C")
               createconstraints(lstTablename.Items(index).ItemData, 1, Trim(lstTablename.Items(index).ToString))
 
               Select Case Form1.DefInstance.Option1(3).Checked
@@ -183,7 +176,7 @@ Partial Friend Class Form1
               lblStatus.Text = "Drop/Create Primary Keys Table, " & Trim(lstTablename.Items(index).ToString)
               PrintLine(fnum2, "Drop/Create Primary Keys Table, " & Trim(lstTablename.Items(index).ToString))
 
-              result = drop_constraints(Trim(lstTablename.Items(index).ToString), "K")
+              drop_constraints(Trim(lstTablename.Items(index).ToString), "K")
               createconstraints(lstTablename.Items(index).ItemData, 6, Trim(lstTablename.Items(index).ToString))
               drop_index(Trim(lstTablename.Items(index).ToString))
               createindex(lstTablename.Items(index).ItemData, Trim(lstTablename.Items(index).ToString))
@@ -242,6 +235,8 @@ Partial Friend Class Form1
         retcode = SQLFreeStmt(ghstmt2, 0)
 
         altertriggers("gifts", 0)
+        check_for_duplicate_transaction_numbers_gifts()
+        retcode = SQLFreeStmt(ghstmt, 0)
         ' The joint pledge fix and the payment totals run inside one trigger bracket. ghstmt is
         ' reset between them so the second routine gets a fresh handle.
         gifts_joint_pledge_credit_fix()
@@ -252,6 +247,8 @@ Partial Friend Class Form1
         retcode = SQLFreeStmt(ghstmt2, 0)
 
         altertriggers("dues", 0)
+        check_for_duplicate_transaction_numbers_dues()
+        retcode = SQLFreeStmt(ghstmt, 0)
         dues_joint_pledge_credit_fix()
         retcode = SQLFreeStmt(ghstmt, 0)
         dues_payment_totals()
@@ -312,7 +309,7 @@ Partial Friend Class Form1
           End If
           Select Case lstTablename.Items(index).ItemData
             Case 0, 15, 43, 44
-              result = drop_constraints(Trim(lstTablename.Items(index).ToString), "F")
+              drop_constraints(Trim(lstTablename.Items(index).ToString), "F")
               ' Foreign keys return here, after their tables have new keys and the lookup rows
               ' exist. Keep this loop after the data fixes and lookups.
               createconstraints(lstTablename.Items(index).ItemData, 3, Trim(lstTablename.Items(index).ToString))

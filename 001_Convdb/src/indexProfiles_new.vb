@@ -18,7 +18,7 @@ Module indexProfiles_new
 
         Else
 
-            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
 
         End If
 
@@ -33,7 +33,7 @@ Module indexProfiles_new
 
         Else
 
-            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
 
         End If
 
@@ -47,7 +47,7 @@ Module indexProfiles_new
 
         Else
 
-            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+            retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
 
         End If
 
@@ -72,7 +72,7 @@ Module indexProfiles_new
                     DescribeError(ghdbc, ghstmt)
                     Exit Sub
                 End If
-                retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+                retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
             End If
             cmd = " sp_statistics '" & Replace(tablename, "'", "''") & "'"
         Else
@@ -144,7 +144,7 @@ Module indexProfiles_new
 
         Loop
 
-        retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+        retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
         For indexmaxnum = 0 To indexindcntr - 1
             cmd = ""
             ' SQL Server names the index as table.index, while Oracle takes the index name alone.
@@ -164,7 +164,7 @@ Module indexProfiles_new
 
             End If
         Next indexmaxnum
-        retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_DROP)
+        retcode = SQLFreeStmt(ghstmt, SQL_USE_OPT.SQL_CLOSE)
 
     End Sub
 End Module

@@ -183,9 +183,9 @@ exitit:
 		' Oracle script folder.
 		Select Case Form1.DefInstance.Option1.Item(3).Checked
 			Case True
-				FileOpen(ff, Trim(triggers.homedir) & "\SQL Scripts\fieldlst update 80.sql", OpenMode.Input, , OpenShare.Shared)
+				FileOpen(ff, Trim(triggers.homedir) & "\SQL scripts\fieldlst update 80.sql", OpenMode.Input, , OpenShare.Shared)
 			Case Else
-				FileOpen(ff, Trim(triggers.homedir) & "\OracleScripts\fieldlst update 80.sql", OpenMode.Input, , OpenShare.Shared)
+				FileOpen(ff, Trim(triggers.homedir) & "\Oraclescripts\fieldlst update 80.sql", OpenMode.Input, , OpenShare.Shared)
 		End Select
 		
 		If Err.Number > 0 Then
