@@ -25,7 +25,7 @@ for p in "${PROJECTS[@]}"; do
 done
 
 # Services the tests use: the database stand-in and a display for the Windows Forms programs.
-bash stubs/odbc/start-db.sh --reset || fail "database stand-in"
+bash stubs/odbc/start-db.sh || fail "database stand-in"
 . stubs/odbc/env.sh
 if [ -z "${DISPLAY:-}" ]; then
 	Xvfb :97 -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &
@@ -56,7 +56,10 @@ run_tests() { # folder dll
 	[ $rc -eq 0 ] || [ $((fails + errors)) -gt 0 ] || failed=$((failed + 1))
 }
 
+# Each database program's tests start from the seed database.
+bash stubs/odbc/start-db.sh --reset >/dev/null || fail "database reset"
 run_tests 001_Convdb/tests/bin/Debug Convdb.Tests.dll
+bash stubs/odbc/start-db.sh --reset >/dev/null || fail "database reset"
 run_tests 002_createtables/tests/bin/Debug createtables.Tests.dll
 run_tests 006_SageNAATAUUtil/tests/bin/Debug Sage.NA.AT_AU.Util.Tests.dll
 run_tests 005_SageNAATAUConsole/tests/bin/Debug Sage.NA.AT_AU.Console.Tests.dll

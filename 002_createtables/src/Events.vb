@@ -677,7 +677,7 @@ evnt_expenses_exit:
     ''' returns 0. This function reads a control on Form1, so Form1.DefInstance must exist when it
     ''' runs.
     ''' </summary>
-    Public Function activity_create(ByRef ctype_Renamed As Short) As Short
+    Public Function activity_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         If ctype_Renamed = 0 Then
             cmd = ""
             ' When Option1(3) is checked, the table name is written in square brackets, the

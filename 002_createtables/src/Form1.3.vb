@@ -23,8 +23,6 @@ Partial Class Form1
 		Dim restar As Object
         Dim retcodestr As String
         Dim notfound As Short
-		Dim str_check As String
-		Dim str_null As String
 
 		Dim cb As Boolean
 		cb = True
@@ -56,8 +54,8 @@ Partial Class Form1
 				str_tablespreports = "tablespace millreports"
 				str_nonclustered = ""
 				str_nocheck = " ADD ("
-				str_check = ""
-				str_null = "null"
+				str_SQLNull = ""
+				str_OracleNull = "null"
 				millreports = ""
 				paren = ")"
 				' On Oracle, str_nocheck opens "ADD (" and paren2 closes it with an index
@@ -81,8 +79,8 @@ Partial Class Form1
 				' On Oracle they are placed by the millreports tablespace clause instead.
 				millreports = "millreports.."
 				str_tablespreports = ""
-				str_check = "null"
-				str_null = ""
+				str_SQLNull = "null"
+				str_OracleNull = ""
 				paren = ""
 				paren2 = ""
 				str_nocheck = " ADD "

@@ -529,8 +529,8 @@ grant_sqlserver_old_continue:
 			Return 
 		End If
 		
-		' The label text comes from the list entry at Profiles.index, not from tablenum.
-		DefInstance.lblStatus.Text = Trim(lstTablename.Items.Item(Profiles.index).ToString()) & " - create view"
+		' The label text comes from the list entry at Membership.index, not from tablenum.
+		DefInstance.lblStatus.Text = Trim(lstTablename.Items.Item(Membership.index).ToString()) & " - create view"
 		
 		' tablename is ByRef, so the caller's variable also becomes "national". The view is
 		' national_full, but it reads from the nationality table.

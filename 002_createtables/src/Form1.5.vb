@@ -58,7 +58,7 @@ Partial Friend Class Form1
 		If tablenum >= 90 Then Exit Sub
 		'********************************************************
 		
-		lblStatus.Text = Trim(lstTablename.Items.Item(Profiles.index).ToString) & " - create view"
+		lblStatus.Text = Trim(lstTablename.Items.Item(Membership.index).ToString) & " - create view"
 		
 		If tablenum = 25 Then
 			' The view is named national_full but reads from the nationality table.

@@ -15,6 +15,19 @@ Partial Friend Class Form1
 	''' While True, the next constructed Form1 is taken as the default instance.
 	''' </summary>
 	Private Shared m_InitializingDefInstance As Boolean
+	Public Shared Property DefInstance() As Form1
+		Get
+			If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
+				m_InitializingDefInstance = True
+				m_vb6FormDefInstance = New Form1()
+				m_InitializingDefInstance = False
+			End If
+			DefInstance = m_vb6FormDefInstance
+		End Get
+		Set
+			m_vb6FormDefInstance = Value
+		End Set
+	End Property
 	
 	''' <summary>
 	''' Windows Forms needs a single-threaded apartment for COM-based features such as dialogs and

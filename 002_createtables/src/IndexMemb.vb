@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports Microsoft.VisualBasic.Compatibility
 Module IndexMemb
+    Const i_SQL_CLOSE As Short = 0
     ''' <summary>
     ''' Builds the three benefits indexes in order. Each one is attempted only if the one before it
     ''' succeeded, so a failure on ben01 leaves ben02 and ben03 uncreated.

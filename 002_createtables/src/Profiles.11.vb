@@ -141,7 +141,7 @@ Partial Module Profiles
 	''' Builds and runs the create statement for the relation table, reporting or closing the
 	''' statement in the same way as school_create.
 	''' </summary>
-	Public Function relation_create(ByRef ctype_Renamed As Short) As Short
+	Public Function relation_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 		
 		cmd = "create table relation ("
 		' The identity text goes between the size and "not null", as it does for the school key.

@@ -5,7 +5,7 @@ Partial Module Profiles
     ''' Creates the solicitations table and, when the Blanks menu item is checked, inserts one
     ''' default row. The insert is attempted only if the CREATE did not return SQL_ERROR.
     ''' </summary>
-    Function solicitation_create(ByRef ctype_Renamed As Short) As Short
+    Function solicitations_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         cmd = "create table solicitations( "
         cmd = cmd & "sol_code                        char(6)               not null,"
         cmd = cmd & "sol_val                         char(65)              null    ,"

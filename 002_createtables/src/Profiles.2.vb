@@ -281,7 +281,7 @@ Partial Module Profiles
     ''' <summary>
     ''' Creates contactinfo only when ctype_Renamed is 0 and always returns 0.
     ''' </summary>
-    Function contactinfo_create(ByRef ctype_Renamed As Short) As Short
+    Function contactinfo_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         If ctype_Renamed = 0 Then
 
             cmd = " create table contactinfo ("

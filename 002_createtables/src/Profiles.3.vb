@@ -10,7 +10,7 @@ Partial Module Profiles
     ''' Builds the create statement for corebio and runs it in one call. The order of fragments here
     ''' is the order in which the server creates the columns.
     ''' </summary>
-    Function corebio_create(ByRef ctype_Renamed As Short) As Short
+    Function corebio_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         ' Plain assignment discards whatever an earlier statement left in cmd.
         cmd = "create table corebio ("
 
@@ -262,7 +262,7 @@ Partial Module Profiles
     ''' Follows the same pattern as corebio_create, for the name table. The same rules apply to the
     ''' str_* values, the trailing commas and the not-null columns without defaults.
     ''' </summary>
-    Function name_create(ByRef ctype_Renamed As Short) As Short
+    Function name_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         ' Clearing cmd first keeps an earlier statement from being prefixed to this one.
         cmd = ""
         cmd = cmd & " create table name("

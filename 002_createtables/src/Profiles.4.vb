@@ -192,7 +192,7 @@ getnextone:
 
     End Function
 
-    Public Function bookmarks_create(ByRef ctype_Renamed As Short) As Short
+    Public Function bookmarks_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 
 
         ' Only a ctype_Renamed of 0 creates the table. Any other value returns without running
@@ -269,7 +269,7 @@ getnextone:
     ''' The many NOT NULL columns below carry no DEFAULT in this statement. Every insert into
     ''' address must give them values.
     ''' </summary>
-    Public Function address_create(ByRef ctype_Renamed As Short) As Short
+    Public Function address_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 
         cmd = System.Convert.ToString("create table address (")
         cmd = cmd & " addrkey                         " & str_numeric & "(13,0) " & str_identity & " not null,"

@@ -113,7 +113,7 @@ Partial Module Profiles
 	''' Builds and runs CREATE TABLE custombio. ctype_Renamed is not read, so every type gets the
 	''' same statement.
 	''' </summary>
-	Function custombio_create(ByRef ctype_Renamed As Short) As Short
+	Function custombio_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 		cmd = "create table custombio("
 		
 		cmd = cmd & " cbiokey                          " & str_numeric & "(13,0) " & str_identity & " not null,"

@@ -126,7 +126,7 @@ Partial Module Profiles
     ''' Same pattern as payments_create, for the recurring table. Only ctype_Renamed 0 builds it,
     ''' and the result is always 0.
     ''' </summary>
-    Public Function sustainerpayments_create(ByRef ctype_Renamed As Short) As Short
+    Public Function sustainerpayments_create(Optional ByRef ctype_Renamed As Short = 0) As Short
         If ctype_Renamed = 0 Then
 
 

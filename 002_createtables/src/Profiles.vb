@@ -6,7 +6,6 @@ Partial Module Profiles
     Public holdvalue As Short
     Public stopprog As Boolean
     Public filenum As Short
-    Public index As Short
     Public numberofgroups As Short
     ''' <summary>
     ''' The C_ codes run from 0 to 13 without gaps. A new code must take a value not already used.
@@ -29,25 +28,15 @@ Partial Module Profiles
     ''' VB upper bounds are inclusive, so this array has 101 rows (0 to 100) by 2 columns (0 to 1).
     ''' </summary>
     Dim ltable(100, 1) As String
-    ''' <summary>
-    ''' These start as empty strings, so concatenating them adds nothing until they are set.
-    ''' </summary>
-    Public str_nonclustered As String = ""
     Public str_varchar As String
-    Public paren As String = ""
-    Public paren2 As String = ""
     Public str_numeric As String
     Public str_date As String
     Public str_money As String
     Public str_identity As String
-    Public str_df_user As String
-    Public str_df_date As String
     Public str_tablespdata As String
     Public str_tablespindex As String
     Public str_tablespreports As String
-    Public str_nocheck As String
     Public millreports As String
-    Public fnum2 As Short
 
     ''' <summary>
     ''' Builds the CIRCLES create statement in cmd and runs it on the shared statement handle
@@ -266,7 +255,7 @@ Partial Module Profiles
     ''' Builds and runs the RECEIPTS create statement on ghstmt. A failure is shown through
     ''' DescribeError.
     ''' </summary>
-    Public Function receipts_create(ByRef [ctype] As Short) As Short
+    Public Function receipts_create(Optional ByRef [ctype] As Short = 0) As Short
         '**************************************************************************************************
         '   Create table RECEIPTS for receipt activity for members and Nets.
         '**************************************************************************************************

@@ -21,7 +21,7 @@ Partial Module createpending
 		' The null keyword comes from one of two profile strings, one placed before the default
 		' clause and one after it, so the column suits each database's ordering rule. Keep both
 		' strings and their positions.
-		cmd = cmd & " reluserid   char(30) " & Profiles.str_SQLNull & " default(" & Profiles.str_df_user & ") " & Profiles.str_OracleNull & ","
+		cmd = cmd & " reluserid   char(30) " & Profiles.str_SQLNull & " default(" & Membership.str_df_user & ") " & Profiles.str_OracleNull & ","
 		cmd = cmd & " relugroup   char(1)               null,"
 		cmd = cmd & " relrelatid  char(10)              null    ,"
 		' This has the same width as relkey, numeric(13,0), so it can hold any value relkey can.
@@ -163,7 +163,7 @@ Partial Module createpending
 		cmd = cmd & " coredate     " & Profiles.str_date & "      null,"
 		' Here the null keyword always follows the default clause directly, instead of coming from
 		' the profile strings used for reluserid.
-		cmd = cmd & " coreuserid   " & Profiles.str_varchar & "(30)  default(" & Profiles.str_df_user & ") null,"
+		cmd = cmd & " coreuserid   " & Profiles.str_varchar & "(30)  default(" & Membership.str_df_user & ") null,"
 		cmd = cmd & " coreugroup   char(1)               null,"
 		cmd = cmd & " coreconst    char(6)               null,"
 		cmd = cmd & " coresex      char(1)               null    ,"

@@ -21,10 +21,10 @@ Module createpending
 		cmd = cmd & " nameid       char(10)              null,"
 		cmd = cmd & " namedoc      char(1)               null,"
 		cmd = cmd & " namedate     " & str_date & "              null,"
-		' The default expression is pasted in from Profiles.str_df_user, so that value must
+		' The default expression is pasted in from Membership.str_df_user, so that value must
 		' already be valid SQL for a default clause. Keep the default between the two null
 		' fragments.
-		cmd = cmd & " nameuserid   " & str_varchar & "(30) " & str_SQLNull & " default(" & Profiles.str_df_user & ") " & str_OracleNull & ","
+		cmd = cmd & " nameuserid   " & str_varchar & "(30) " & str_SQLNull & " default(" & Membership.str_df_user & ") " & str_OracleNull & ","
 		cmd = cmd & " nameugroup   char(1)               null,"
 		cmd = cmd & " nametitle    char(30)              null,"
 		cmd = cmd & " namelast     char(55)              null,"
@@ -165,7 +165,7 @@ Module createpending
 		cmd = cmd & " commdoc      char(1)               null,"
 		cmd = cmd & " commdate     " & str_date & "      null,"
 		' Same default and null layout as nameuserid.
-		cmd = cmd & " commuserid   " & str_varchar & "(30) " & str_SQLNull & " default(" & Profiles.str_df_user & ") " & str_OracleNull & ","
+		cmd = cmd & " commuserid   " & str_varchar & "(30) " & str_SQLNull & " default(" & Membership.str_df_user & ") " & str_OracleNull & ","
 		cmd = cmd & " commugroup   char(1)               null,"
 		cmd = cmd & " commtype     char(6)               null,"
 		cmd = cmd & " commcommnt   " & str_varchar & "(4000)          null    ,"
@@ -274,7 +274,7 @@ Module createpending
 		cmd = cmd & " findoc                          char(1)               null    ,"
 		cmd = cmd & " findate                         " & str_date & "               null    ,"
 		' Same default and null layout as nameuserid.
-		cmd = cmd & " finuserid                       " & str_varchar & "(30) " & str_SQLNull & " default(" & Profiles.str_df_user & ") " & str_OracleNull & ","
+		cmd = cmd & " finuserid                       " & str_varchar & "(30) " & str_SQLNull & " default(" & Membership.str_df_user & ") " & str_OracleNull & ","
 		cmd = cmd & " finugroup                       char(1)               null    ,"
 		cmd = cmd & " fintype                         char(6)               null,"
 		cmd = cmd & " finamount                       " & str_money & "                 null    ,"

@@ -1,6 +1,11 @@
 Option Strict Off
 Option Explicit On
 Module Membership
+    Public index As Short
+    Public str_nonclustered As String = ""
+    Public str_df_user As String
+    Public str_df_date As String
+    Public str_nocheck As String
     ''' <summary>
     ''' Loop counter shared by every grant loop in this module. The loops run one after another and
     ''' never nest, so reuse is only safe while no creator calls another from inside its loop.

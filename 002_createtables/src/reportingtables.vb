@@ -1133,7 +1133,7 @@ Continue_Renamed:
     ''' Creates report_printers; every column is not null, and printer_path and printer_driver are
     ''' 256 wide, matching report_options.default_printer.
     ''' </summary>
-    Public Function report_printers_create(ByRef ctype_Renamed As Short) As Short
+    Public Function report_printers_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 
         If ctype_Renamed = 0 Then
             cmd = "create table " & millreports & "report_printers ("
@@ -1332,7 +1332,7 @@ Continue_Renamed:
                     Call createscripts_oracle(lfilename)
                     lfilename = homedir & "\Oraclescripts\Oracle - Pledge Reports.sql"
                     Call createscripts_oracle(lfilename)
-                    lfilename = homedir & "\Oraclescripts\Oracle - Prospect Tracking Reports.SQL"
+                    lfilename = homedir & "\Oraclescripts\Oracle - Prospect Tracking reports.sql"
                     Call createscripts_oracle(lfilename)
                     lfilename = homedir & "\Oraclescripts\Oracle - PDA Reports.SQL"
                     Call createscripts_oracle(lfilename)

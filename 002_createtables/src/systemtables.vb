@@ -94,7 +94,7 @@ Module systemtables
 	''' Creates merchant_account. merprimkey is the identity column, while merkey is a plain
 	''' char(12), so inserts must supply merkey themselves.
 	''' </summary>
-	Public Sub merchant_account(ByRef ctype_Renamed As Short)
+	Public Sub merchant_account_create(ByRef ctype_Renamed As Short)
 		cmd = " create table merchant_account ("
 		cmd = cmd & " merkey         char(12)     not null,"
 		cmd = cmd & " merid          char(12)     not null,"
@@ -361,9 +361,9 @@ Module systemtables
 		If Form1.DefInstance.Option1(3).Checked Then
 			' The script must hold one complete statement per line. Each line is executed on its
 			' own, so a statement split across lines fails piece by piece.
-			FileOpen(fnum, Trim(homedir) & "\SQL Scripts\fieldlst update.sql", OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
+			FileOpen(fnum, Trim(homedir) & "\SQL scripts\fieldlst update.sql", OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
 		Else
-			FileOpen(fnum, Trim(homedir) & "\OracleScripts\fieldlst update.sql", OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
+			FileOpen(fnum, Trim(homedir) & "\Oraclescripts\fieldlst update.sql", OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
 		End If
 		' A file that cannot be opened ends the Sub after a message box. The table then stays
 		' created and filled, with no update applied.
@@ -403,7 +403,7 @@ nextline:
 	''' The table is built only when ctype_Renamed is 0. Any other value leaves the database
 	''' untouched.
 	''' </summary>
-	Public Function filters_create(ByRef ctype_Renamed As Short) As Short
+	Public Function filters_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 		If ctype_Renamed = 0 Then
 			cmd = "CREATE TABLE filters ("
 			cmd = cmd & "user_name   " & str_varchar & " (30)  NOT NULL ,"
@@ -600,7 +600,7 @@ nextline:
 	''' <summary>
 	''' The table is built only when ctype_Renamed is 0. sortfieldN and orderN come in five pairs.
 	''' </summary>
-	Public Function sorts_create(ByRef ctype_Renamed As Short) As Short
+	Public Function sorts_create(Optional ByRef ctype_Renamed As Short = 0) As Short
 		If ctype_Renamed = 0 Then
 			cmd = "CREATE TABLE sorts ("
 			cmd = cmd & "userid     " & str_varchar & " (30) NOT NULL ,"
@@ -1190,7 +1190,7 @@ nextline:
 	''' every row. A failed seed insert leaves the Sub at once, so the remaining users, the role
 	''' grants and the closing updates are all skipped.
 	''' </summary>
-	Public Sub userlist_create(ByRef ctype_Renamed As Short)
+	Public Sub userlist_create(Optional ByRef ctype_Renamed As Short = 0)
 		cmd = "Create table userlist ("
 		cmd = cmd & "    user_name       char (30) NOT NULL ,"
 		cmd = cmd & "    user_date       " & str_date & " NOT NULL ,"
@@ -1241,8 +1241,8 @@ nextline:
 			retcode = SQLFreeStmt(ghstmt, 0)
 			
 			' A checked Option1(3) selects SQL Server here and throughout the module, as getdate()
-			' and the 'SQL Scripts' paths show. Unchecked means Oracle, with sysdate and
-			' 'OracleScripts'.
+			' and the 'SQL scripts' paths show. Unchecked means Oracle, with sysdate and
+			' 'Oraclescripts'.
 			If Form1.DefInstance.Option1(3).Checked Then
 				' T-SQL accepts INSERT without INTO. The Oracle inserts below must keep INTO.
 				cmd = "Insert userlist(user_name, user_postuser, user_date,user_group, user_gtnum, user_dtnum, user_sql_group, "

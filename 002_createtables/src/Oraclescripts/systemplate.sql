@@ -1,0 +1,2 @@
+update systemplate set sysdefault = 'N' where sysdefault is null
+/

@@ -1,0 +1,3 @@
+if not exists (select * from report_descripts where report_name = 'Membership Reports' and report_type = 'S')
+    insert into report_descripts (report_name, report_type, report_groups) values ('Membership Reports', 'S', 'membership')
+go

@@ -1,0 +1,5 @@
+create or replace procedure proc15 as
+    v_version varchar2(10);
+begin
+    select version into v_version from sysinfo;
+end;
