@@ -85,7 +85,7 @@ Partial Friend Class Form1
         If Form1.DefInstance.Option1(3).Checked = False Then
             PrintLine(fnum2, "drop trigger in Oracle")
             lblStatus.Text = "drop trigger in Oracle"
-            cmd = "drop trigger ta_research_source;"
+            cmd = "drop trigger ta_research_source"
             retcode = SQLExecDirect(ghstmt, cmd, Len(cmd))
             retcode = SQLFreeStmt(ghstmt, SQL_CLOSE)
             ' Both return codes are discarded, so a missing ta_research_source does not halt the

@@ -22,7 +22,7 @@ Module datafix
     Public Sub update_research_source()
         'this cmd will update research_source table and clear out donor.donrresfl = Y, and set research_source.resdonrkey = 0
         cmd = " Update donor "
-        cmd = cmd & " set donrresfl = 'N' where donrresfl = 'Y';"
+        cmd = cmd & " set donrresfl = 'N' where donrresfl = 'Y'"
         If SQLExecDirect(ghstmt, cmd, Len(cmd)) = -1 Then
             DescribeError(ghdbc, ghstmt)
         End If
@@ -31,7 +31,7 @@ Module datafix
         retcode = SQLFreeStmt(ghstmt2, 0)
 
         cmd = " Update research_source "
-        cmd = cmd & " set resdonrkey = 0 where resdonrkey > 0;"
+        cmd = cmd & " set resdonrkey = 0 where resdonrkey > 0"
         If SQLExecDirect(ghstmt, cmd, Len(cmd)) = -1 Then
             DescribeError(ghdbc, ghstmt)
         End If

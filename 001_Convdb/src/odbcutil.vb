@@ -342,7 +342,7 @@ Module odbcutil
 		' set txn isolation mode to serializable and establish a database connection
 		' using our generic subroutine
 		'---------------------------------------------------------------------------
-		nDummy = 15
+		nDummy = 8
 		retcode = SQLSetConnectnumOption(ghdbc, SQL_TXN_ISOLATION, nDummy)
 		' nDummy is overwritten here with the length of the completed connect string.
 		retcode = SQLDriverConnect(ghdbc, Form1.DefInstance.Handle.ToInt32, gsConnectString.Value, Len(gsConnectString.Value), gsResultString.Value, Len(gsResultString.Value), nDummy, SQL_DRIVER_COMPLETE)

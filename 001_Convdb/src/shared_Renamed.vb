@@ -488,6 +488,8 @@ skip_group:
         ElseIf tablenum = 80 Or tablenum >= 280 Or (tablenum >= 100 And tablenum <= 121) Then
             If tablenum = 287 Then
                 cmd = "  grant insert, update on " & Trim(tablename) & " to MILL"
+                retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
+                retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
             ElseIf tablenum = 80 Or tablenum > 290 And tablenum < 451 Or (tablenum > 280 And tablenum < 284) Then
                 ' These tables get ALL for millennium_admin only. No group is granted and the
                 ' result is not checked.
@@ -732,6 +734,12 @@ skip_group:
         If tablenum >= 280 Or (tablenum >= 100 And tablenum <= 121) Then
             If tablenum = 287 Then
                 cmd = "  grant insert, update on " & Trim(tablename) & " to mill"
+                Application.DoEvents()
+                retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
+                If retcode = ODBC32.SQL_ERROR Then
+                    DescribeError(ghdbc, ghstmt)
+                End If
+                retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
             ElseIf tablenum >= 281 And tablenum <= 283 Or (tablenum >= 291 And tablenum <= 450) Then
                 ' Only millennium_admin is granted on 281 to 283 and 291 to 450.
                 cmd = "  grant select,insert,update,delete on " & Trim(tablename) & " to millennium_admin"

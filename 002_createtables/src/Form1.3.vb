@@ -140,6 +140,7 @@ Partial Class Form1
 		lblStatus.Text = ""
 		If Check1(9).CheckState Then
 			For index = 0 To lstTablename.Items.Count - 1
+				If stopprog = True Then GoTo stopped
 				If lstTablename.GetSelected(index) Then
 					long_tablename = Trim(lstTablename.Items.Item(index).ToString())
 					action = "D"

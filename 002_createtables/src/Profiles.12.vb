@@ -44,7 +44,7 @@ Partial Module Profiles
 
             ElseIf Form1.DefInstance.Option1(3).Checked = True Then
                 Select Case tablenum
-                    Case 189, 190, 191, 192, 193, 194, 195, 199, 102
+                    Case 188, 189, 190, 191, 192, 193, 194, 195, 199, 102, 115
                         ' These table numbers are qualified with the millreports database and the
                         ' default owner (the two dots). All other tables are looked up in the
                         ' current database.

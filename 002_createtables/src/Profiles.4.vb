@@ -62,6 +62,8 @@ Partial Module Profiles
             cmd = cmd & " and sysstat & 0xf = 3)" & Chr(10)
             cmd = cmd & " exec sp_helpconstraint " & VB.Trim(tablename)
         Else
+            ' Oracle keeps no default constraints, so there is nothing to drop for "D".
+            If contype = "D" Then Exit Sub
             cmd = System.Convert.ToString("select Constraint_Name from USER_CONSTRAINTS")
             ' Oracle keeps unquoted table names in upper case, so the name is upper-cased to
             ' match. Quotes are doubled so the literal stays closed.

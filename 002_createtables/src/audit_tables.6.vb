@@ -155,7 +155,7 @@ Partial Module audit_tables
         ' Returns before any SQL is built when checkforcolumn reports deathkey on audit_death as
         ' True, so calling this again sends no second create statement. The other two builders
         ' have no such check, and a create on an existing table goes to DescribeError.
-        If checkforcolumn("deathkey", "audit_death") = True Then Return
+        If common.checkforcolumn("deathkey", "audit_death") = True Then Return
 
         cmd = "create table audit_death ("
 
