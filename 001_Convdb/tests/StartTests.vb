@@ -102,6 +102,15 @@ Public Class StartTests
 			Assert.Equal(" create index corebio09 on corebio (corealtid)ON [default]", cmd)
 			f.createconstraints(8206, 2, "collection_status")
 			Assert.Contains("collection_status", cmd)
+			' The SQL Server strings Form1.3.vb sets when Option1(3) is checked.
+			f.Option1(3).Checked = True
+			str_nocheck = " ADD "
+			str_nonclustered = "NONCLUSTERED"
+			paren = ""
+			f.createconstraints(401, 6, "keyvalue")
+			Assert.Equal("Alter table keyvalue ADD constraint pk_keyvalue primary key NONCLUSTERED (kvuser, kvkey)", Regex.Replace(Trim(cmd), "\s+", " "))
+			f.createconstraints(118, 2, "online_import_mapping")
+			Assert.StartsWith("Alter table online_import_mapping ADD CONSTRAINT df_autorunexam DEFAULT ('0", Regex.Replace(Trim(cmd), "\s+", " "))
 			cmd = ""
 			f.createconstraints(6928, 2, "ecommerce_pending")
 			Assert.Equal("", cmd)
