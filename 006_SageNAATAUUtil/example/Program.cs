@@ -1,8 +1,8 @@
 // The update console's part, run under Mono with the stand-ins (the WPF console itself cannot run here):
-// starts the product endpoint stand-in (port 80) and a loopback mail server (netDumbster), writes an update
-// catalogue and the settings, then through ClientManager/PluginManager loads the plug-in, lists the catalogue's
-// updates for its product, downloads one, installs it, sends the notification mails, records and reads the
-// history, and finally checks the plug-in again with the endpoint down.
+// starts the product endpoint and invoice API stand-ins (port 80) and a loopback mail server (netDumbster), writes an
+// update catalogue and the settings, then through ClientManager/PluginManager loads the plug-in, lists the catalogue's
+// updates for its product and its pending invoice, downloads one update, installs it, sends the notification mails,
+// records and reads the history, and finally checks the plug-in again with the endpoint down.
 //   mono SAU.Example.exe [work folder]        exit code 0 when every step worked
 using System;
 using System.Collections.Generic;
@@ -32,15 +32,20 @@ namespace SAU.Example
             var endpointfile = Path.Combine(work, "endpoint.txt");
             File.WriteAllText(endpointfile, "12.3.0.0\tSN-1001");
             var catalogue = WriteCatalogue(work, bin, endpointfile);
+            var customersfile = Path.Combine(work, "customers.txt");
+            File.WriteAllText(customersfile, "SN-1001\t" + DateTime.Today.AddDays(200).ToString("yyyy-MM-dd"));
 
             var smtpserver = SimpleSmtpServer.Start();
             try
             {
                 WriteSettings(work, catalogue, smtpserver.Configuration.Port);
                 using (new ProductEndpoint(endpointfile))
+                using (new InvoiceApi(customersfile))
                 {
                     ConsolePart(bin, endpointfile);
                 }
+                var invoicemail = smtpserver.ReceivedEmail.FirstOrDefault(m => m.Headers["Subject"].StartsWith("Invoice available"));
+                Step("invoice mail received", invoicemail != null, invoicemail == null ? "(none)" : invoicemail.Headers["Subject"] + " -> " + invoicemail.Headers["To"] + ": " + invoicemail.MessageParts[0].BodyData.Replace("\r", "").Replace("\n", " "));
                 Step("mail server received", smtpserver.ReceivedEmailCount > 0, string.Join(" | ", smtpserver.ReceivedEmail.Select(m => m.Headers["Subject"] + " -> " + m.Headers["To"])));
             }
             finally
@@ -71,6 +76,7 @@ namespace SAU.Example
                 Step("plug-in loaded, version and serial from the endpoint", product.VersionId == "12.3.0.0" && rows.All(r => r.VersionId == "12.3.0.0" && r.SerialNumber == "SN-1001"), product.VersionId + " " + product.SerialNumber);
                 foreach (var r in rows) Console.WriteLine("    update: {0} {1} -> {2} [{3}] {4} bytes", r.DisplayName, r.VersionId, r.FutureVersionId, r.UpdateId, r.FileLength);
                 Step("catalogue updates listed", rows.Count == 2, rows.Count + " row(s), " + pm.availUpdates + " available");
+                Step("invoice link on the product", pm.CountInvoicesAvailable == 1 && rows.All(r => r.linkInvoice.StartsWith("http://localhost/invoices/view/")), rows[0].linkInvoice);
 
                 // J8: download & install the newest one, as ManageUpdates does
                 var row = rows.OrderByDescending(r => new Version(r.FutureVersionId)).First();
@@ -126,19 +132,23 @@ namespace SAU.Example
   <Product Id=""{0}"" MnS=""false"">
     <Feed Key=""ms.linkone"" Value=""http://localhost/support"" />
     <Feed Key=""ms.linktwo"" Value=""http://localhost/details"" />
+    <Feed Key=""ms.enable"" Value=""4523"" />
+    <Feed Key=""ms.linkinvoice"" Value=""http://localhost/invoices/view/"" />
+    <Feed Key=""ms.linkinvapi"" Value=""http://localhost{3}"" />
     <Update UpdateId=""U-1240"" VersionId=""12.4.0.0"" FriendlyName=""Release 12.4"" UpdateTypeId=""Release"" FileName=""ProductUpdate.zip"" Url=""files/ProductUpdate.zip"" FileLength=""{1}""
             Description=""Release 12.4;launchparms=&quot;{2}&quot; 12.4.0.0"" />
     <Update UpdateId=""U-1231"" VersionId=""12.3.1.0"" FriendlyName=""Patch 12.3.1"" UpdateTypeId=""Patch"" FileName=""ProductUpdate.zip"" Url=""files/ProductUpdate.zip"" FileLength=""{1}""
             Description=""Patch 12.3.1;launchparms=&quot;{2}&quot; 12.3.1.0"" />
     <Update UpdateId=""U-1200"" VersionId=""12.0.0.0"" FriendlyName=""Old release"" FileName=""ProductUpdate.zip"" Url=""files/ProductUpdate.zip"" />
   </Product>
-</Catalogue>", PRODUCTID, length, endpointfile));
+</Catalogue>", PRODUCTID, length, endpointfile, InvoiceApi.PATH));
             return new Uri(path).AbsoluteUri;
         }
 
         private static void WriteSettings(string work, string catalogue, int smtpport)
         {
             new SAU_UpdateService { updateserviceuri = catalogue }.StoreMe();
+            File.Delete(SAU_Environment.GetAppStoragePath("ProductOverrides.xml"));   // no notification dates of an earlier run
             var env = new SAU_Environment(true);
             env.download.directory = Path.Combine(work, "Downloads");
             env.smtp.server = "localhost";
@@ -146,6 +156,7 @@ namespace SAU.Example
             env.smtp.from = "updates@localhost";
             env.smtp.useSSL = env.smtp.useCustomCredentials = false;
             env.emailnotification.available = env.emailnotification.downloaded = env.emailnotification.installed = "admin@localhost";
+            env.emailnotification.invoicesavailable = "billing@localhost";
             env.StoreMe();
             ClientManager.RefreshEnvironment();
         }

@@ -10,6 +10,10 @@ namespace Sage.NA.AT_AU.Util
     [Serializable]
     public class SAUData
     {
+        public string ProductId { get; set; }
+        public string SerialNumber { get; set; }
+        public string ClientId { get; set; }
+        public string InvoiceSearchParms { get; set; }
     }
 
     /// <summary>

@@ -19,7 +19,11 @@ namespace Sage.NA.AT_AU.Util
             SendEmail = true;
         }
 
-        public ManagedProductInfo(IManagedProduct3 plugin) : this() { }
+        /// <summary>SID: what the invoice lookup needs to find this customer's invoices, as the plug-in reports it</summary>
+        public ManagedProductInfo(IManagedProduct3 plugin) : this()
+        {
+            SID = new SAUData { ProductId = plugin.ProductId, SerialNumber = plugin.SerialNumber, ClientId = plugin.ClientId, InvoiceSearchParms = plugin.InvoiceSearchParms };
+        }
 
         public string ProductId { get; set; }
         public string ProductLineName { get; set; }

@@ -6,6 +6,7 @@ using System.IO;
 using System.Linq;
 using Sage.NA.AT_AU.Util.Resources;
 using Sage.Ssdp.Security.Client;
+using WebEndpoint;
 using Xunit;
 
 namespace Sage.NA.AT_AU.Util.Tests
@@ -99,6 +100,35 @@ namespace Sage.NA.AT_AU.Util.Tests
                 var rows = new BindingList<BindingProduct>();
                 Assert.Equal(0, pm.ProductInfo(ref rows, false));
                 Assert.Equal(new[] { "2.0.0.0" }, updated);
+            }
+        }
+
+        [Fact]
+        public void CheckForUpdates_WithAnInvoicePending_ShowsItsLinkAndMailsIt_AndDropsTheLinkOncePaid()
+        {
+            stage.Settings(e => e.emailnotification.invoicesavailable = "billing@localhost");
+            using (var pm = new PluginManager(Plugins))
+            {
+                pm.RefreshInventory();
+                var link = UpdateRow(pm).linkInvoice;
+                Assert.StartsWith("http://localhost/invoices/view/", link);
+                Assert.NotEqual("http://localhost/invoices/view/", link);
+                Assert.Equal(1, pm.CountInvoicesAvailable);
+                var mail = stage.Smtp.ReceivedEmail.Single();
+                Assert.Contains("Invoice available", mail.Headers["Subject"]);
+                Assert.Contains(link, mail.MessageParts[0].BodyData);
+
+                try
+                {
+                    InvoiceApi.Paid = true;
+                    pm.ForceRefreshInventory();
+                }
+                finally
+                {
+                    InvoiceApi.Paid = false;
+                }
+                Assert.Equal(0, pm.CountInvoicesAvailable);
+                Assert.Empty(UpdateRow(pm).linkInvoice);
             }
         }
 

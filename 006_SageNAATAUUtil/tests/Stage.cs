@@ -11,8 +11,8 @@ using Xunit;
 namespace Sage.NA.AT_AU.Util.Tests
 {
     /// <summary>
-    /// The stand-ins and settings every test uses: the product endpoint (port 80), a loopback mail server, an update
-    /// catalogue in a temp folder. The machine's settings folder is moved aside and put back afterwards.
+    /// The stand-ins and settings every test uses: the product endpoint and the invoice API (port 80), a loopback mail
+    /// server, an update catalogue in a temp folder. The machine's settings folder is moved aside and put back afterwards.
     /// </summary>
     public sealed class Stage : IDisposable
     {
@@ -25,6 +25,7 @@ namespace Sage.NA.AT_AU.Util.Tests
         private readonly string storage = Path.GetDirectoryName(SAU_Environment.GetAppStoragePath("x"));
         private readonly string backup;
         private ProductEndpoint endpoint;
+        private readonly InvoiceApi invoiceapi;
 
         public Stage()
         {
@@ -43,6 +44,9 @@ namespace Sage.NA.AT_AU.Util.Tests
   <Product Id=""{0}"">
     <Feed Key=""ms.linkone"" Value=""http://localhost/care"" />
     <Feed Key=""ms.linktwo"" Value=""http://localhost/details"" />
+    <Feed Key=""ms.enable"" Value=""4523"" />
+    <Feed Key=""ms.linkinvoice"" Value=""http://localhost/invoices/view/"" />
+    <Feed Key=""ms.linkinvapi"" Value=""http://localhost{3}"" />
     <Update UpdateId=""U2"" VersionId=""2.0.0.0"" FriendlyName=""Two"" FileName=""Setup.zip"" Url=""files/Setup.zip"" Description=""Two;launchparms=&quot;{1}&quot; 2.0.0.0"" />
     <Update UpdateId=""U0"" VersionId=""0.9.0.0"" FriendlyName=""Old"" FileName=""Setup.zip"" Url=""files/Setup.zip"" />
   </Product>
@@ -50,7 +54,10 @@ namespace Sage.NA.AT_AU.Util.Tests
     <Update UpdateId=""M2"" VersionId=""2.0.0.0"" FriendlyName=""Two"" FileName=""Setup.zip"" Url=""files/Setup.zip"" />
   </Product>
   <Product Id=""Sage.US.SAU"" MnS=""true"" />
-</Catalogue>", PRODUCT, EndpointFile, MNSPRODUCT));
+</Catalogue>", PRODUCT, EndpointFile, MNSPRODUCT, InvoiceApi.PATH));
+            var customers = Path.Combine(Work, "customers.txt");
+            File.WriteAllText(customers, "SN-7\t" + DateTime.Today.AddDays(200).ToString("yyyy-MM-dd"));
+            invoiceapi = new InvoiceApi(customers);
 
             new SAU_UpdateService { updateserviceuri = new Uri(Path.Combine(Work, "catalogue.xml")).AbsoluteUri }.StoreMe();
             Reset();
@@ -95,6 +102,7 @@ namespace Sage.NA.AT_AU.Util.Tests
         public void Dispose()
         {
             StopEndpoint();
+            invoiceapi.Dispose();
             Smtp.Stop();
             Directory.Delete(storage, true);
             Directory.Move(backup, storage);
