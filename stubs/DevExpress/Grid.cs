@@ -46,7 +46,7 @@ namespace DevExpress.Xpf.Grid
         public GridControl()
         {
             columns.CollectionChanged += Columns_CollectionChanged;
-            grid.SelectionChanged += (s, e) => { if (view != null) view.RaiseFocusedRowChanged(grid.SelectedItem); };
+            grid.SelectionChanged += (s, e) => { if (view != null) view.RaiseFocusedRowChanged(); };
             grid.PreviewMouseLeftButtonDown += Grid_PreviewMouseLeftButtonDown;
             grid.PreviewMouseRightButtonUp += Grid_PreviewMouseRightButtonUp;
             Content = grid;
@@ -357,11 +357,11 @@ namespace DevExpress.Xpf.Grid
             return owner == null ? null : owner.ColumnAt(e.OriginalSource);
         }
 
-        internal void RaiseFocusedRowChanged(object row)
+        internal void RaiseFocusedRowChanged()
         {
             if (FocusedRowChanged != null)
             {
-                FocusedRowChanged(this, new FocusedRowChangedEventArgs(row));
+                FocusedRowChanged(this, new FocusedRowChangedEventArgs());
             }
         }
 
@@ -394,12 +394,6 @@ namespace DevExpress.Xpf.Grid
 
     public class FocusedRowChangedEventArgs : EventArgs
     {
-        public FocusedRowChangedEventArgs(object newRow)
-        {
-            NewRow = newRow;
-        }
-
-        public object NewRow { get; private set; }
     }
 
     public class ShowingEditorEventArgs : CancelEventArgs

@@ -21,7 +21,6 @@ namespace Sage.Ssdp.Security.Client
         public string SerialNumber { get; set; }
         public string ClientId { get; set; }
         public string Locale { get; set; }
-        public Feed[] Attributes { get { return attributes.ToArray(); } }
 
         public void addAttribute(string key, string value)
         {
