@@ -16,6 +16,7 @@ namespace Sage.US.SBS.NPS.Millennium
             if (regkey != null)
             {
                 retVal = regkey.GetValue(value, defaultvalue);
+                regkey.Close();
             }
             return retVal;
         }
