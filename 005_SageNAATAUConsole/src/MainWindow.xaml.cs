@@ -83,9 +83,18 @@ namespace Sage.NA.AT_AU.Console
 
         private static string GetDefaultBrowserPath()
         {
-            Microsoft.Win32.RegistryKey regkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(@"http\shell\open\command", false);
-            string browserPath = ((string)regkey.GetValue(null, null)).Split('"')[1];
-            return browserPath;
+            using (Microsoft.Win32.RegistryKey regkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(@"http\shell\open\command", false))
+            {
+                string command = (string)regkey.GetValue(null, null);
+                string[] parts = command.Split('"');
+                if (parts.Length > 1)
+                {
+                    return parts[1];
+                }
+                int exeEnd = command.IndexOf(".exe", StringComparison.OrdinalIgnoreCase);
+                string browserPath = exeEnd >= 0 ? command.Substring(0, exeEnd + 4) : command.Trim();
+                return browserPath;
+            }
         }
 
         private void ManageMenuSelection(string selection)
@@ -181,10 +190,12 @@ namespace Sage.NA.AT_AU.Console
                 Uri HelpURL = new Uri(System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "WebHelp", "Default_CSH.htm"));
 
                 var strport = "\"" + HelpURL + "#" + currenthelpid + "\"";
-                System.Diagnostics.Process myprocess = System.Diagnostics.Process.Start(GetDefaultBrowserPath(), strport);
-                // Beginning with IE7 we have a performance optimization
-                // that disallows focus stealing. Must bring front through SetWindowsPos call.
-                SetWindowPos(myprocess.MainWindowHandle, hwndtop, 0, 0, 0, 0, SWPNOMOVE | SWPNOSIZE | SWPSHOWWINDOW);
+                using (System.Diagnostics.Process myprocess = System.Diagnostics.Process.Start(GetDefaultBrowserPath(), strport))
+                {
+                    // Beginning with IE7 we have a performance optimization
+                    // that disallows focus stealing. Must bring front through SetWindowsPos call.
+                    SetWindowPos(myprocess.MainWindowHandle, hwndtop, 0, 0, 0, 0, SWPNOMOVE | SWPNOSIZE | SWPSHOWWINDOW);
+                }
             }
             catch (Exception ex)
             {
