@@ -37,7 +37,8 @@ BPwd = ""
 		Exit Function
 	Else
 		ModVal = hash(UserName)
-		keylen = Len(UserName)
+		Dim KeyName As String = KeyText(UserName)
+		keylen = Len(KeyName)
 		CounterLimit = keylen
 		Do While (Len(Password) < 30)
 			Password = Password & " "
@@ -45,9 +46,9 @@ BPwd = ""
 		For n = 0 To 29
 			If (n + 1) >= keylen Then
 				intk = n Mod keylen
-				temp = Asc(Mid(UserName, intk + 1, 1))
+				temp = Asc(Mid(KeyName, intk + 1, 1))
 			Else
-				temp = Asc(Mid(UserName, n + 1, 1))
+				temp = Asc(Mid(KeyName, n + 1, 1))
 			End If
 
 			PWFactor = ModVal / temp
@@ -117,17 +118,16 @@ Public Function hash(ByRef text As String) As Double
     Dim consum As Short
     Dim prev As Short
 
-    text = text & Space(30)
-    text = Left(text, 30)
-    str_len = Len(Trim(text))
-    tray2 = Asc(Mid(text, 2, 1))
+    Dim work As String = Left(text & Space(30), 30)
+    str_len = Len(Trim(work))
+    tray2 = Asc(Mid(work, 2, 1))
 
     consum = 0
 
-    text = Trim(text)
+    work = Trim(work)
 
     For mcrowd = 0 To str_len - 1
-        temp = Asc(Mid(text, mcrowd + 1, 1))
+        temp = Asc(Mid(work, mcrowd + 1, 1))
         For i = 7 To 0 Step -1
             If temp >= 2 ^ i Then
                 Bin_space(mcrowd * 8 + 7 - i) = 1
@@ -244,7 +244,7 @@ Private Function DoubleMod(ByRef X As Double, ByRef Y As Double) As Double
     Dim virgule As Short
     R = X / Y
     Res = R
-    virgule = InStr(CStr(R), ".")
+    virgule = InStr(CStr(R), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
     If (virgule <> 0) Then
         Res = Left(R, virgule - 1)
     End If
@@ -262,19 +262,19 @@ Public Function PasswordDecode(ByRef UserName As String, ByRef encPwd As String)
     Dim n As Integer
     wr.Value = ""
     If (encPwd <> "") And (UserName <> "") Then
-        encPwd = BinToChar(encPwd)
+        Dim encChars As String = BinToChar(encPwd)
         Skey.Value = MakeKey(UserName)
         With wr
-            Mid(.Value, 1, 1) = Chr(Asc(Mid(encPwd, 1, 1)) Xor Asc(Mid(Skey.Value, 1, 1)))
+            Mid(.Value, 1, 1) = Chr(Asc(Mid(encChars, 1, 1)) Xor Asc(Mid(Skey.Value, 1, 1)))
         End With
 
         For n = 1 To 29
 
             With Skey
-                Mid(.Value, n + 1, 1) = Chr((Asc(Mid(Skey.Value, n + 1, 1)) + Asc(Mid(encPwd, n, 1))) Mod 256)
+                Mid(.Value, n + 1, 1) = Chr((Asc(Mid(Skey.Value, n + 1, 1)) + Asc(Mid(encChars, n, 1))) Mod 256)
             End With
             With wr
-                Mid(.Value, n + 1, 1) = Chr(Asc(Mid(encPwd, n + 1, 1)) Xor Asc(Mid(Skey.Value, n + 1, 1)))
+                Mid(.Value, n + 1, 1) = Chr(Asc(Mid(encChars, n + 1, 1)) Xor Asc(Mid(Skey.Value, n + 1, 1)))
             End With
         Next
     End If
@@ -291,21 +291,25 @@ Private Function MakeKey(ByRef login As String) As String
     Dim Kval As Short
     Dim getchar As New Microsoft.VisualBasic.Compatibility.VB6.FixedLengthString(1)
 
-    mlogin = Len(login)
+    Dim keyLogin As String = KeyText(login)
+    mlogin = Len(keyLogin)
     ModVal = hash(login)
     Secretkey = Space(30)
 
     ' for longer or shorter login, recycle - replace login chars
     For Kval = 0 To 29
         If (Kval + 1 >= mlogin) Then
-            getchar.Value = Mid(login, (Kval Mod mlogin) + 1, 1)
+            getchar.Value = Mid(keyLogin, (Kval Mod mlogin) + 1, 1)
         Else
-            getchar.Value = Mid(login, Kval + 1, 1)
+            getchar.Value = Mid(keyLogin, Kval + 1, 1)
         End If
         Mid(Secretkey, Kval + 1, 1) = Chr(DoubleMod(ModVal, Asc(getchar.Value)))
     Next Kval
 
     MakeKey = Secretkey
+End Function
+Private Function KeyText(ByVal text As String) As String
+    KeyText = Trim(Left(text & Space(30), 30))
 End Function
 Private Function BinToChar(ByRef in_str As String) As String
 
@@ -379,7 +383,8 @@ Public Function MillEncrypt(ByRef PrimaryKey As String, ByRef EncColumn As Strin
 		Exit Function
 	Else
 		ModVal = hash(PrimaryKey)
-		keylen = Len(PrimaryKey)
+		Dim KeyName As String = KeyText(PrimaryKey)
+		keylen = Len(KeyName)
 		CounterLimit = keylen
 		Do While (Len(EncColumn) < 30)
 			EncColumn = EncColumn & " "
@@ -387,9 +392,9 @@ Public Function MillEncrypt(ByRef PrimaryKey As String, ByRef EncColumn As Strin
 		For n = 0 To 29
 			If (n + 1 >= keylen) Then
 				crowd = n Mod keylen
-				temp = Asc(Mid(PrimaryKey, crowd + 1, 1))
+				temp = Asc(Mid(KeyName, crowd + 1, 1))
 			Else
-				temp = Asc(Mid(PrimaryKey, n + 1, 1))
+				temp = Asc(Mid(KeyName, n + 1, 1))
 			End If
 
 			PWFactor = ModVal / temp
@@ -425,19 +430,19 @@ Public Function MillDecode(ByRef PrimaryKey As String, ByRef EncColumn As String
     Dim n As Integer
     wr.Value = ""
     If (EncColumn <> "") And (PrimaryKey <> "") Then
-        EncColumn = BinToChar(EncColumn)
+        Dim encChars As String = BinToChar(EncColumn)
         Skey.Value = MakeKey(PrimaryKey)
         With wr
-            Mid(.Value, 1, 1) = Chr(Asc(Mid(EncColumn, 1, 1)) Xor Asc(Mid(Skey.Value, 1, 1)))
+            Mid(.Value, 1, 1) = Chr(Asc(Mid(encChars, 1, 1)) Xor Asc(Mid(Skey.Value, 1, 1)))
         End With
 
         For n = 1 To 29
 
             With Skey
-                Mid(.Value, n + 1, 1) = Chr((Asc(Mid(Skey.Value, n + 1, 1)) + Asc(Mid(EncColumn, n, 1))) Mod 256)
+                Mid(.Value, n + 1, 1) = Chr((Asc(Mid(Skey.Value, n + 1, 1)) + Asc(Mid(encChars, n, 1))) Mod 256)
             End With
             With wr
-                Mid(.Value, n + 1, 1) = Chr(Asc(Mid(EncColumn, n + 1, 1)) Xor Asc(Mid(Skey.Value, n + 1, 1)))
+                Mid(.Value, n + 1, 1) = Chr(Asc(Mid(encChars, n + 1, 1)) Xor Asc(Mid(Skey.Value, n + 1, 1)))
             End With
         Next
     End If
