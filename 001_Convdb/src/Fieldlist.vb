@@ -59,11 +59,11 @@ Module Fieldlist
         ' to match. Doubling single quotes keeps a quote inside a name from ending the literal.
         cmd += "         table_name = '" & Replace(UCase(tablename), "'", "''") & "' "
         cmd += "       and column_name = '" & Replace(UCase(columnname), "'", "''") & "';"
-        ' Looks up foreign keys by column name only, and only among constraints whose names begin
+        ' Looks up foreign keys on this table's column, and only among constraints whose names begin
         ' with FK.
         cmd += "     cursor c_user_cons_columns is"
         cmd += "     select constraint_name from"
-        cmd += "         user_cons_columns where column_name=v_columnname"
+        cmd += "         user_cons_columns where column_name=v_columnname and table_name=v_tablename"
         cmd += "         and constraint_name like 'FK%' ;"
         cmd += " begin"
         cmd += "     open c_user_tab_columns ;"
@@ -83,7 +83,7 @@ Module Fieldlist
         cmd += "             select r_constraint_name into const_name from"
         cmd += "                 user_constraints where constraint_name=const_name ;"
         cmd += "             select table_name into refer from"
-        cmd += "                 user_cons_columns where constraint_name=const_name ;"
+        cmd += "                 user_constraints where constraint_name=const_name ;"
         cmd += "             refer := lower(refer) ;"
         cmd += "         end if ;"
         cmd += "         close c_user_cons_columns ;"
@@ -273,7 +273,7 @@ Module Fieldlist
         cmd += "        table_name = '" & Replace(UCase(tablename), "'", "''") & "';"
         cmd += "     cursor c_user_cons_columns is"
         cmd += "     select constraint_name from"
-        cmd += "         user_cons_columns where column_name=v_columnname"
+        cmd += "         user_cons_columns where column_name=v_columnname and table_name=v_tablename"
         cmd += "         and constraint_name like 'FK%' ;"
         cmd += " begin"
         cmd += "     open c_user_tab_columns ;"
@@ -289,7 +289,7 @@ Module Fieldlist
         cmd += "             select r_constraint_name into const_name from"
         cmd += "                 user_constraints where constraint_name=const_name ;"
         cmd += "             select table_name into refer from"
-        cmd += "                 user_cons_columns where constraint_name=const_name ;"
+        cmd += "                 user_constraints where constraint_name=const_name ;"
         cmd += "             refer := lower(refer) ;"
         cmd += "         end if ;"
         cmd += "         close c_user_cons_columns ;"
@@ -523,7 +523,7 @@ Module Fieldlist
         cmd += "                'TRIBUTE_TYPES', 'TRIBUTE_REASON','NOTIFICATIONS','TRIBUTE_CARDS','PLEDGE_TYPES','CAMPAIGN_DIVISION' );" & vbLf
         cmd += "     cursor c_user_cons_columns is" & vbLf
         cmd += "     select constraint_name from" & vbLf
-        cmd += "         user_cons_columns where column_name=v_columnname" & vbLf
+        cmd += "         user_cons_columns where column_name=v_columnname and table_name=v_tablename" & vbLf
         cmd += "         and constraint_name like 'FK%' ;" & vbLf
         cmd += " begin" & vbLf
         cmd += "     open c_user_tab_columns ;" & vbLf
@@ -539,7 +539,7 @@ Module Fieldlist
         cmd += "             select r_constraint_name into const_name from" & vbLf
         cmd += "                 user_constraints where constraint_name=const_name ;" & vbLf
         cmd += "             select table_name into refer from" & vbLf
-        cmd += "                 user_cons_columns where constraint_name=const_name ;" & vbLf
+        cmd += "                 user_constraints where constraint_name=const_name ;" & vbLf
         cmd += "             refer := lower(refer) ;" & vbLf
         cmd += "         end if ;" & vbLf
         cmd += "         close c_user_cons_columns ;" & vbLf
