@@ -109,6 +109,7 @@ Partial Friend Class Form1
         cmd = cmd & "  startpos       integer;" & vbLf
         cmd = cmd & "  v_CursorID     integer;" & vbLf
         cmd = cmd & "  v_dummy        integer;" & vbLf
+        cmd = cmd & "  viewfailed     boolean := false;" & vbLf
         cmd = cmd & "begin" & vbLf
         cmd = cmd & "v_CursorID := DBMS_SQL.OPEN_CURSOR;" & vbLf
         ' Views are walked in name order by taking MIN(VIEW_NAME) greater than the previous name,
@@ -131,8 +132,11 @@ Partial Friend Class Form1
         cmd = cmd & "    else " & vbLf
         cmd = cmd & "      compiletext := 'Create or replace view ' || rtrim(viewname$) || ' as Select * ' || substr(viewtext,startpos);" & vbLf
         cmd = cmd & "    end if; " & vbLf
-        cmd = cmd & "    DBMS_SQL.PARSE(v_CursorID,compiletext,DBMS_SQL.native);" & vbLf
-        cmd = cmd & "    v_dummy := DBMS_SQL.EXECUTE(v_CursorID);" & vbLf
+        cmd = cmd & "    begin" & vbLf
+        cmd = cmd & "      DBMS_SQL.PARSE(v_CursorID,compiletext,DBMS_SQL.native);" & vbLf
+        cmd = cmd & "      v_dummy := DBMS_SQL.EXECUTE(v_CursorID);" & vbLf
+        cmd = cmd & "    exception when others then viewfailed := true;" & vbLf
+        cmd = cmd & "    end;" & vbLf
         cmd = cmd & "  end if;" & vbLf
         cmd = cmd & "select MIN(VIEW_NAME) into viewname$ from dba_views,viewlist" & vbLf
         cmd = cmd & " Where RTrim(VIEW_NAME) = RTrim(upper(vlist_name))" & vbLf
@@ -141,6 +145,7 @@ Partial Friend Class Form1
         cmd = cmd & "end loop;" & vbLf
         cmd = cmd & "DBMS_SQL.CLOSE_CURSOR(v_CursorID);" & vbLf
         cmd = cmd & "commit;" & vbLf
+        cmd = cmd & "if viewfailed then raise_application_error(-20001, 'One or more views could not be recompiled.'); end if;" & vbLf
         cmd = cmd & "end;" & vbLf
         cmd = cmd & "end;"
 
