@@ -116,9 +116,10 @@ Partial Friend Class Form1
                 cmd = "alter table " & Trim(tablename) & " enable  TRIGGER ALL"
             End If
         End If
-        ' The result is not checked, so a failed enable or disable passes silently.
+        ' A failed enable or disable is reported through DescribeError.
         retcode = SQLExecDirect(ghstmt, cmd, Len(cmd))
         If retcode = SQL_ERROR Then
+            DescribeError(ghdbc, ghstmt)
         End If
         retcode = SQLFreeStmt(ghstmt, SQL_CLOSE)
     End Sub
