@@ -772,9 +772,9 @@ Module Reporting
                 cmd = cmd & "giftsolicitationdate datetime NULL ,"
                 cmd = cmd & "gifttype_value varchar (65) NULL ,"
                 cmd = cmd & "gifttender_value varchar (65) NULL ,"
-                ' giftconstituenttype_value is 6 wide here, while every other _value column in
-                ' this table is 65. Longer lookup text will not fit.
-                cmd = cmd & "giftconstituenttype_value varchar (6) NULL ,"
+                ' giftconstituenttype_value is 65 wide here, like every other _value column in
+                ' this table.
+                cmd = cmd & "giftconstituenttype_value varchar (65) NULL ,"
                 cmd = cmd & "giftclassification1_value varchar (65) NULL ,"
                 cmd = cmd & "giftaccountdivision_value varchar (65) NULL ,"
                 cmd = cmd & "giftaccountgoal_value varchar (65) NULL,"
