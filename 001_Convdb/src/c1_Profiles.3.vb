@@ -179,6 +179,12 @@ Partial Module c1_Profiles
                cmd = cmd & " CONSTRAINT df_table_07   default 'N' for table_07,"
                cmd = cmd & " CONSTRAINT df_table_10   default 'N' for table_10,"
             End If
+            If tablenum = 9922 Then
+               cmd = cmd & " CONSTRAINT df_" & Trim(tablename) & "_dist DEFAULT (' ') for table_dist,"
+               cmd = cmd & " CONSTRAINT df_" & Trim(tablename) & "_terr DEFAULT (' ') for table_terr,"
+               cmd = cmd & " CONSTRAINT df_" & Trim(tablename) & "_regn DEFAULT (' ') for table_regn,"
+               cmd = cmd & " CONSTRAINT df_" & Trim(tablename) & "_zone DEFAULT (' ') for table_zone,"
+            End If
             '******************************************************************
             '******************************************************************
             cmd = cmd & " CONSTRAINT df_" & Trim(tablename) & "_actv DEFAULT ('N') for table_actv"
