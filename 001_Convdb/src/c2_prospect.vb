@@ -410,6 +410,7 @@ Module c2_prospect
 			DescribeError(ghdbc, ghstmt)
 		Else
 			retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
+			customprospect_constraints = True
 		End If
 		
 	End Function
