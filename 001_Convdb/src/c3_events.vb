@@ -249,6 +249,7 @@ Partial Module c3_events
 			DescribeError(ghdbc, ghstmt)
 		Else
 			retcode = SQLFreeStmt(ghstmt, 0)
+			guest_items_constraints = True
 		End If
 	End Function
 	''' <summary>
@@ -363,6 +364,7 @@ Partial Module c3_events
 			DescribeError(ghdbc, ghstmt)
 		Else
 			retcode = SQLFreeStmt(ghstmt, 0)
+			items_constraints = True
 		End If
 	End Function
 End Module
