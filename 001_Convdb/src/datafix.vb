@@ -1013,7 +1013,7 @@ Module datafix
             cmd = " declare countum integer;"
             cmd = cmd & " begin"
             cmd = cmd + " select count(*) into countum from userlist where user_name = '" + sql_text(UCase(user_name)) & "';"
-            cmd = cmd & " if countum = 0 then"
+            cmd = cmd & " if countum > 0 then"
             cmd = cmd & "     DELETE userlist where user_name = '" + sql_text(UCase(user_name)) & "';"
             cmd = cmd & " end if;"
             cmd = cmd & " select count(*) into countum from userlist where user_name = '" & sql_text(user_name) & "';"
