@@ -1614,7 +1614,7 @@ Module indexprofiles
 				' This drops the null-named statistics row, which trims to "". On the SQL Server
 				' path it is also the only filter for key indexes, since sp_statistics lists them
 				' too. On Oracle the query has already removed PK_ and UQ_ names.
-				If Not (Mid(indexname, 1, 3) = "pk_") And Not (Mid(indexname, 1, 3) = "uq_") And Trim(indexname) > "" Then
+				If Not (LCase(Mid(indexname, 1, 3)) = "pk_") And Not (LCase(Mid(indexname, 1, 3)) = "uq_") And Trim(indexname) > "" Then
 					' Duplicates are caught only against the previous stored name. This works
 					' because sp_statistics returns an index's rows together. For example, an
 					' index on (a, b) yields two rows named the same, and only one is stored.
