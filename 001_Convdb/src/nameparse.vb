@@ -50,20 +50,20 @@ Module nameparse
         InCol = LTrim(Replace(" " & InCol, " Rose Marie ", " Rose~Marie "))
         InCol = LTrim(Replace(" " & InCol, " Sugar Rae ", " Sugar~Rae "))
 
-        ' These patterns have no trailing space, so a longer second part is joined as well, e.g.
+        ' These patterns also join the second part when it is spelled with a final e, e.g.
         ' "Jo Anne Lee" becomes "Jo~Anne Lee".
-        InCol = LTrim(Replace(" " & InCol, " Beth Ann", " Beth~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Dee Ann", " Dee~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Dorothy Ann", " Dorothy~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Ellen Ann", " Ellen~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Jo Ann", " Jo~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Lea Ann", " Lea~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Lee Ann", " Lee~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Leigh Ann", " Leigh~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Lu Ann", " Lu~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Mary Ann", " Mary~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Rae Ann", " Rae~Ann"))
-        InCol = LTrim(Replace(" " & InCol, " Ruth Ann", " Ruth~Ann"))
+        InCol = fJoinAnn(InCol, "Beth")
+        InCol = fJoinAnn(InCol, "Dee")
+        InCol = fJoinAnn(InCol, "Dorothy")
+        InCol = fJoinAnn(InCol, "Ellen")
+        InCol = fJoinAnn(InCol, "Jo")
+        InCol = fJoinAnn(InCol, "Lea")
+        InCol = fJoinAnn(InCol, "Lee")
+        InCol = fJoinAnn(InCol, "Leigh")
+        InCol = fJoinAnn(InCol, "Lu")
+        InCol = fJoinAnn(InCol, "Mary")
+        InCol = fJoinAnn(InCol, "Rae")
+        InCol = fJoinAnn(InCol, "Ruth")
 
         InCol = LTrim(Replace(" " & InCol, " Dos ", " Dos~"))
         ' Periods were removed above, so the period in "St." is put back only here, on the joined
@@ -79,10 +79,10 @@ Module nameparse
         ' be glued on its own and "De" would be left as a separate word.
         InCol = LTrim(Replace(" " & InCol, " Van De ", " Van~De~"))
         InCol = LTrim(Replace(" " & InCol, " Van Den ", " Van~Den~"))
+        InCol = LTrim(Replace(" " & InCol, " Van Der ", " Van~Der~"))
         InCol = LTrim(Replace(" " & InCol, " Vander ", " Vander~"))
         InCol = LTrim(Replace(" " & InCol, " Van ", " Van~"))
         InCol = LTrim(Replace(" " & InCol, " Ver ", " Ver~"))
-        InCol = LTrim(Replace(" " & InCol, " Van Der ", " Van~Der~"))
         InCol = LTrim(Replace(" " & InCol, " Von Der ", " Von~Der~"))
         InCol = LTrim(Replace(" " & InCol, " Von ", " Von~"))
         InCol = LTrim(Replace(" " & InCol, " Mc ", " Mc~"))
@@ -95,6 +95,11 @@ Module nameparse
         InCol = LTrim(Replace(" " & InCol, " (", "~("))
         InCol = LTrim(Replace(InCol, ",", ""))
         fPrepName = Trim(InCol)
+    End Function
+    Private Function fJoinAnn(ByVal InCol As String, ByVal FirstName As String) As String
+        InCol = Replace(" " & InCol & " ", " " & FirstName & " Ann ", " " & FirstName & "~Ann ")
+        InCol = Replace(InCol, " " & FirstName & " Anne ", " " & FirstName & "~Anne ")
+        fJoinAnn = LTrim(Mid(InCol, 2, Len(InCol) - 2))
     End Function
     Public Function fTrimPrefix(ByVal InCol As String) As String
         Dim TitlePart As String
@@ -179,7 +184,8 @@ Module nameparse
                 "OD", "O.D.", _
                 "DC", "D.C.", _
                 "EdD", "Ed.D.", "EDD", _
-                "esq", "ESQ"
+                "esq", "ESQ", _
+                "CLU", "CNP", "LPN", "RN"
                 LeftName = Left(LeftName, Len(LeftName) - InStr(StrReverse(LeftName), " "))
                 LeftName = Replace(LeftName, ",", "")
             Case Else
@@ -212,7 +218,7 @@ Module nameparse
         ' A middle name exists only when at least three words remain, and only the second word is
         ' taken.
         If WhiteSpaceAt > 0 Then
-            MNPart = Mid(MNPart, InStr(MNPart, " ") + 1, Len(Mid(MNPart, InStr(MNPart, " ") + 1, InStr(Mid(MNPart, InStr(MNPart, " ") + 1, Len(MNPart)), " "))))
+            MNPart = Mid(MNPart, InStr(MNPart, " ") + 1, Len(Mid(MNPart, InStr(MNPart, " ") + 1, InStr(Mid(MNPart, InStr(MNPart, " ") + 1, Len(MNPart)), " "))) - 1)
         Else
             MNPart = ""
         End If
@@ -243,7 +249,7 @@ Module nameparse
         ElseIf Left(TitlePart, 10) Like "*r. & Mrs." Then
             TitlePart = Left(TitlePart, 10)
         ElseIf InStr(TitlePart, " ") > 0 Then
-            Select Case Left(TitlePart, InStr(TitlePart, " ") - 1)
+            Select Case Replace(Left(TitlePart, InStr(TitlePart, " ") - 1), ".", "")
                 Case "Coach", "Admiral", "Adm", _
                         "Captain", "Cpt", "Capt", _
                         "Commander", "Cmd", _
@@ -290,7 +296,7 @@ Module nameparse
                         "esq", "ESQ"
                     SuffixPart = Right(SuffixPart, InStr(StrReverse(SuffixPart), " ") - 1)
                 Case "Ret", "Ret."
-                    SuffixPart = Right(Trim(fTrimSuffix(SuffixPart)), InStr(StrReverse(SuffixPart), " ") - 2) _
+                    SuffixPart = Mid(RTrim(Left(SuffixPart, InStrRev(SuffixPart, " "))), InStrRev(RTrim(Left(SuffixPart, InStrRev(SuffixPart, " "))), " ") + 1) _
                                 & " " & Right(SuffixPart, InStr(StrReverse(SuffixPart), " ") - 1)
                 Case Else
                     SuffixPart = ""
