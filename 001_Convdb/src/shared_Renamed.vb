@@ -213,10 +213,10 @@ Module shared_Renamed
             pos1 = InStr(strGroupNames, vbTab)
             pos2 = InStr(strPermissions, vbTab)
 
-            ' The one-character permission is compared with 1 as a number, so only groups whose
+            ' The one-character permission is compared with "1" as text, so only groups whose
             ' pending code is "1" get rights. Any other code skips ahead to freeing the handle.
             Select Case permission.Value
-                Case 1
+                Case "1"
                     cmd = "grant all on " & Trim(tablename) & " to " & Trim(grpname)
 
                 Case Else
@@ -227,6 +227,7 @@ Module shared_Renamed
             Application.DoEvents()
             retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
             If retcode = ODBC32.SQL_ERROR Then
+                DescribeError(ghdbc, ghstmt)
             End If
 skip_group:
             retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
@@ -694,9 +695,9 @@ skip_group:
             pos1 = InStr(strGroupNames, vbTab)
             pos2 = InStr(strPermissions, vbTab)
 
-            ' permission is a String compared with 1 as a number, so "1" matches.
+            ' permission is a String compared with "1" as text, so only "1" matches.
             Select Case permission
-                Case 1
+                Case "1"
                     cmd = "grant select,insert,update,delete on " & Trim(tablename) & " to " & Trim(grpname)
                 Case Else
                     GoTo skip_group
