@@ -421,8 +421,8 @@ nextline:
 			If Form1.DefInstance.Option1.Item(3).Checked = True Then
 				' SQL Server gets two ALTERs in one batch, separated by a line feed. Oracle
 				' changes both columns in a single MODIFY.
-				shared_Renamed.cmd = "alter table serialreceipt_run alter column sruncount numeric(8,0); " & vbLf
-				shared_Renamed.cmd = shared_Renamed.cmd & "alter table serialreceipt_run alter column srunpaycnt numeric(8,0);"
+				shared_Renamed.cmd = "alter table serialreceipt_run alter column sruncount numeric(8,0) not null; " & vbLf
+				shared_Renamed.cmd = shared_Renamed.cmd & "alter table serialreceipt_run alter column srunpaycnt numeric(8,0) not null;"
 			Else
 				shared_Renamed.cmd = "alter table serialreceipt_run modify(sruncount number(8,0), srunpaycnt number(8,0))"
 			End If
