@@ -10,8 +10,8 @@ Module triggers
 
 
     ''' <summary>
-    ''' Shared line buffers. chHoldLine keeps its text between calls, and the routines that append
-    ''' to it start from whatever is left there.
+    ''' Shared line buffers. The routines that append to chHoldLine clear it when they end, so
+    ''' the next one starts empty.
     ''' </summary>
     Public cInputline As String
     Public chHoldLine As String
@@ -296,34 +296,34 @@ Module triggers
         cmd = cmd & " if ASCII(:new.table_ugrp)= 90 then :new.table_mgp1 := 1; end if;" & vbLf
         cmd = cmd & "       end if;" & vbLf
 
-        ' table_mgp2 is keyed on the same upper-case codes 65 to 90 as table_mgp1.
+        ' table_mgp2 is keyed on the lower-case codes 97 to 122, as in the SQL Server trigger.
         cmd = cmd & " if :new.table_mgp2 = 0 then" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 65 then :new.table_mgp2 := 33554432; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 66 then :new.table_mgp2 := 16777216; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 67 then :new.table_mgp2 := 8388608; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 68 then :new.table_mgp2 := 4194304; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 69 then :new.table_mgp2 := 2097152; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 70 then :new.table_mgp2 := 1048576; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 71 then :new.table_mgp2 := 524288; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 72 then :new.table_mgp2 := 262144; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 73 then :new.table_mgp2 := 131072; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 74 then :new.table_mgp2 := 65536; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 75 then :new.table_mgp2 := 32768; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 76 then :new.table_mgp2 := 16384; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 77 then :new.table_mgp2 := 8192; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 78 then :new.table_mgp2 := 4096; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 79 then :new.table_mgp2 := 2048; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 80 then :new.table_mgp2 := 1024; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 81 then :new.table_mgp2 := 512; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 82 then :new.table_mgp2 := 256; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 83 then :new.table_mgp2 := 128; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 84 then :new.table_mgp2 := 64; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 85 then :new.table_mgp2 := 32; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 86 then :new.table_mgp2 := 16; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 87 then :new.table_mgp2 := 8; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 88 then :new.table_mgp2 := 4; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 89 then :new.table_mgp2 := 2; end if;" & vbLf
-        cmd = cmd & " if ASCII(:new.table_ugrp)= 90 then :new.table_mgp2 := 1; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 97 then :new.table_mgp2 := 33554432; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 98 then :new.table_mgp2 := 16777216; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 99 then :new.table_mgp2 := 8388608; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 100 then :new.table_mgp2 := 4194304; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 101 then :new.table_mgp2 := 2097152; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 102 then :new.table_mgp2 := 1048576; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 103 then :new.table_mgp2 := 524288; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 104 then :new.table_mgp2 := 262144; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 105 then :new.table_mgp2 := 131072; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 106 then :new.table_mgp2 := 65536; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 107 then :new.table_mgp2 := 32768; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 108 then :new.table_mgp2 := 16384; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 109 then :new.table_mgp2 := 8192; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 110 then :new.table_mgp2 := 4096; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 111 then :new.table_mgp2 := 2048; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 112 then :new.table_mgp2 := 1024; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 113 then :new.table_mgp2 := 512; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 114 then :new.table_mgp2 := 256; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 115 then :new.table_mgp2 := 128; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 116 then :new.table_mgp2 := 64; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 117 then :new.table_mgp2 := 32; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 118 then :new.table_mgp2 := 16; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 119 then :new.table_mgp2 := 8; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 120 then :new.table_mgp2 := 4; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 121 then :new.table_mgp2 := 2; end if;" & vbLf
+        cmd = cmd & " if ASCII(:new.table_ugrp)= 122 then :new.table_mgp2 := 1; end if;" & vbLf
         cmd = cmd & "       end if;" & vbLf
         cmd = cmd & ""
         Select Case tablenum
@@ -593,8 +593,8 @@ NextInput:
 
             retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
 
-            chHoldLine = ""
         End If
+        chHoldLine = ""
     End Sub
     ''' <summary>
     ''' Runs an Oracle script split on lines holding only "/". A trailing statement without "/" is
@@ -1725,6 +1725,7 @@ NextInput:
         Loop
 
         FileClose(TRIGFILE)
+        chHoldLine = ""
 
     End Sub
     Sub create_sequence(ByRef filenum As Short, ByRef tableprefix As String, ByRef tablename As String)
