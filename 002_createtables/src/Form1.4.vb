@@ -455,9 +455,9 @@ grant_sqlserver_old_continue:
 			
 			System.Windows.Forms.Application.DoEvents()
 			
-			' Sends whatever cmd holds at this point. For table 287 this is the only time its
+			' Sends cmd only for table 287. This is the only time its
 			' grant is executed.
-			If SQLExecDirect(ghstmt, cmd, Len(cmd)) = SQL_ERROR Then
+			If tablenum = 287 AndAlso SQLExecDirect(ghstmt, cmd, Len(cmd)) = SQL_ERROR Then
 				DescribeError(ghdbc, ghstmt)
 			End If
 			retcode = SQLFreeStmt(ghstmt, SQL_CLOSE)
