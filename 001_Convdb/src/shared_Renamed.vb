@@ -827,7 +827,7 @@ skip_group:
         Application.DoEvents()
         retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
         If retcode = ODBC32.SQL_ERROR Then
-
+            DescribeError(ghdbc, ghstmt)
         End If
         retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
 

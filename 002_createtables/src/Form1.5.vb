@@ -91,6 +91,9 @@ Partial Friend Class Form1
 		System.Windows.Forms.Application.DoEvents()
 		
 		retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
+		If retcode = -1 Then
+			Call DescribeError(ghdbc, ghstmt)
+		End If 
 		retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
 		
 		'*****************************************************
