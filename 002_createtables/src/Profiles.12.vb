@@ -175,6 +175,7 @@ Partial Module Profiles
         ' is inserted.
         If retcode = ODBC32.SQL_ERROR Then
             DescribeError(ghdbc, ghstmt)
+            retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
             Exit Function
         End If
         retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
@@ -279,6 +280,7 @@ Partial Module Profiles
             If retcode = ODBC32.SQL_ERROR Then
                 DescribeError(ghdbc, ghstmt)
             End If
+            retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
 
         End If
 
@@ -397,6 +399,7 @@ Partial Module Profiles
         retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
         If retcode = ODBC32.SQL_ERROR Then
             DescribeError(ghdbc, ghstmt)
+            retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
         Else
             retcode = ODBC32.SQLFreeStmt(ghstmt, 0)
         End If
