@@ -373,16 +373,17 @@ Public Function chart_create(ByRef ctype_Renamed As Short) As Short
                     ' This reuses the shared CMD, so the create text is overwritten once the
                     ' insert is built.
                     CMD = "insert into chart_of_accounts"
-                    CMD = CMD & "(chart_code,chart_val,chart_type,chart_grp"
+                    CMD = CMD & "(chart_code,chart_val,chart_type,chart_grp,"
                     CMD = CMD & "chart_div,chart_qu20,"
                     CMD = CMD & "chart_amt1,chart_amt2,chart_mgp1,chart_mgp2,"
                     CMD = CMD & "chart_agp1,chart_agp2,chart_date,chart_user,chart_ugrp,chart_actv,"
-                    CMD = CMD & "chart_camp,chart_mand,chart_goal,chart_macc,chart_chck,chart_dprt, chart_ecom"
+                    CMD = CMD & "chart_camp,chart_mand,chart_goal,chart_macc,chart_chck,chart_dprt, chart_ecom,"
+                    CMD = CMD & "chart_chk1,chart_chk2,chart_chk3,chart_chk4,chart_chk5,chart_chk6,chart_chk7,chart_chk8,chart_chk9,chart_ch10"
                     CMD = CMD & ")"
                     CMD = CMD & "values"
                     ' Single spaces fill the not-null code columns, since char columns with not
                     ' null reject null but accept blanks.
-                    CMD = CMD & "(' ',' ',' ','A'"
+                    CMD = CMD & "(' ',' ',' ','A',"
                     CMD = CMD & "' ','N',"
                     CMD = CMD & "0,0,67108863,67108863,"
                     ' str_df_date is joined in without quotes, so it must already be a complete
@@ -390,8 +391,18 @@ Public Function chart_create(ByRef ctype_Renamed As Short) As Short
                     CMD = CMD & "67108863,67108863," & str_df_date & ",'conv','A','Y',"
                     ' 'N' fills the flag columns chart_mand, chart_chck and chart_ecom in the
                     ' blank row, and ' ' fills the remaining code columns.
-                    CMD = CMD & "' ','N',' ',' ','N',' ', 'N')"
+                    CMD = CMD & "' ','N',' ',' ','N',' ', 'N',"
+                    CMD = CMD & "'N','N','N','N','N','N','N','N','N','N'"
                     CMD = CMD & ")"
+
+                    System.Windows.Forms.Application.DoEvents()
+                    retcode = SQLExecDirect(ghstmt, CMD, Len(CMD))
+
+                    If retcode = SQL_ERROR Then
+                        DescribeError(ghdbc, ghstmt)
+                    Else
+                        retcode = SQLFreeStmt(ghstmt, SQL_CLOSE)
+                    End If
                 End If
             End If
         End If
