@@ -383,7 +383,7 @@ Module c6_pendingtables
             cmd = cmd & str_nocheck
             ' Allowed values are M, R, B, V and a single space. A null ecommethod also passes,
             ' since a CHECK rejects a row only when its test is false.
-            cmd = cmd & " CONSTRAINT ck_ecommethod CHECK (ecommethod in ('M','R','B','V',' ',NULL))"
+            cmd = cmd & " CONSTRAINT ck_ecommethod CHECK (ecommethod in ('M','R','B','V',' '))"
             cmd = cmd & paren
 
         ElseIf ctype_Renamed = 6 Then
