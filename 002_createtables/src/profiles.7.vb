@@ -133,6 +133,7 @@ Partial Module Profiles
             ' Option 0 is SQL_CLOSE. It closes any open cursor but keeps ghstmt allocated, so the
             ' next create routine can reuse the handle.
             retcode = SQLFreeStmt(ghstmt, 0)
+            phone_create = True
         End If
     End Function
     ''' <summary>
