@@ -697,8 +697,8 @@ Module reportingtables
                     cmd = cmd & "giftsolicitationdate datetime NULL ,"
                     cmd = cmd & "gifttype_value varchar (65) NULL ,"
                     cmd = cmd & "gifttender_value varchar (65) NULL ,"
-                    ' This value column is 6 wide, while the other _value columns here are 65.
-                    cmd = cmd & "giftconstituenttype_value varchar (6) NULL ,"
+                    ' This value column is 65 wide, like the other _value columns here.
+                    cmd = cmd & "giftconstituenttype_value varchar (65) NULL ,"
                     cmd = cmd & "giftclassification1_value varchar (65) NULL ,"
                     cmd = cmd & "giftaccountdivision_value varchar (65) NULL ,"
                     cmd = cmd & "giftaccountgoal_value varchar (65) NULL,"
