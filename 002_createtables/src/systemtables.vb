@@ -358,6 +358,7 @@ Module systemtables
 		System.Windows.Forms.Application.DoEvents()
 		Dim fnum As Short
 		fnum = FreeFile
+		On Error Resume Next
 		If Form1.DefInstance.Option1(3).Checked Then
 			' The script must hold one complete statement per line. Each line is executed on its
 			' own, so a statement split across lines fails piece by piece.
@@ -1158,6 +1159,7 @@ nextline:
 		cmd = cmd & " snap_sort43          " & str_numeric & "(13,0) null,"
 		cmd = cmd & " snap_filter43        " & str_numeric & "(13,0) null"
 		cmd = cmd & " ) "
+		cmd = cmd & str_tablespdata
 		If SQLExecDirect(ghstmt, cmd, Len(cmd)) = SQL_ERROR Then
 			DescribeError(ghdbc, ghstmt)
 		Else
@@ -1349,6 +1351,12 @@ nextline:
 							DescribeError(ghdbc, ghstmt)
 							Exit Sub
 						Else
+							retcode = SQLFreeStmt(ghstmt, 0)
+							cmd = "GRANT DBA to millennium_admin"
+							retcode = SQLExecDirect(ghstmt, cmd, Len(cmd))
+							If retcode = SQL_ERROR Then
+								DescribeError(ghdbc, ghstmt)
+							End If
 							retcode = SQLFreeStmt(ghstmt, 0)
 						End If
 					End If
