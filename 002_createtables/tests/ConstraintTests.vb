@@ -79,6 +79,8 @@ Public Class ConstraintTests
 		Assert.EndsWith(" constraint df_item_name_actv DEFAULT ('N') FOR table_actv", Sent(5502, 2, "item_name"))
 		Assert.Equal("Alter table userlist ADD CONSTRAINT df_user_pinboard DEFAULT (' ') FOR user_pinboard, CONSTRAINT df_user_serialreceipts DEFAULT ('0') FOR user_serialreceipts", Sent(281, 2, "userlist"))
 		Assert.Contains("CONSTRAINT df_report_run_user DEFAULT (SUSER_SNAME()) FOR report_run_user,", Sent(189, 2, "report_descripts"))
+		' The lookup of number 9922 has four more blank-filled columns, on both databases.
+		Assert.Contains(" CONSTRAINT df_countries_zone DEFAULT (' ') for table_zone,", Sent(9922, 2, "countries"))
 
 		UseDatabase(False)
 		Assert.Equal("Alter table bookmarks MODIFY ( bkmdate DEFAULT (sysdate), bkmuserid DEFAULT (user), bkmugroup DEFAULT (' '), bkmfnum DEFAULT ('80'), bkmcrdate DEFAULT (sysdate))", Sent(80, 2, "bookmarks"))
