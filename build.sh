@@ -13,12 +13,12 @@ fail() { echo "build.sh: $*" >&2; exit 1; }
 gcc -shared -fPIC -o stubs/odbc/libdsnprompt.so stubs/odbc/dsnprompt.c || fail "prompt plug-in"
 
 PROJECTS=(
-	001_Convdb/tests/Convdb.Tests.vbproj
-	002_createtables/tests/createtables.Tests.vbproj
-	006_SageNAATAUUtil/tests/Sage.NA.AT_AU.Util.Tests.csproj
-	006_SageNAATAUUtil/example/Example.csproj
-	005_SageNAATAUConsole/src/Sage.NA.AT_AU.Console.csproj
-	005_SageNAATAUConsole/tests/Sage.NA.AT_AU.Console.Tests.csproj
+	Conv_db/tests/Convdb.Tests.vbproj
+	createtables/tests/createtables.Tests.vbproj
+	Sage.NA.AT_AU.Util/tests/Sage.NA.AT_AU.Util.Tests.csproj
+	Sage.NA.AT_AU.Util/example/Example.csproj
+	Sage.NA.AT_AU.Console/src/Sage.NA.AT_AU.Console.csproj
+	Sage.NA.AT_AU.Console/tests/Sage.NA.AT_AU.Console.Tests.csproj
 )
 for p in "${PROJECTS[@]}"; do
 	dotnet build "$p" -nologo -v q -clp:ErrorsOnly || fail "build of $p"
@@ -58,14 +58,14 @@ run_tests() { # folder dll
 
 # Each database program's tests start from the seed database.
 bash stubs/odbc/start-db.sh --reset >/dev/null || fail "database reset"
-run_tests 001_Convdb/tests/bin/Debug Convdb.Tests.dll
+run_tests Conv_db/tests/bin/Debug Convdb.Tests.dll
 bash stubs/odbc/start-db.sh --reset >/dev/null || fail "database reset"
-run_tests 002_createtables/tests/bin/Debug createtables.Tests.dll
-run_tests 006_SageNAATAUUtil/tests/bin/Debug Sage.NA.AT_AU.Util.Tests.dll
-run_tests 005_SageNAATAUConsole/tests/bin/Debug Sage.NA.AT_AU.Console.Tests.dll
+run_tests createtables/tests/bin/Debug createtables.Tests.dll
+run_tests Sage.NA.AT_AU.Util/tests/bin/Debug Sage.NA.AT_AU.Util.Tests.dll
+run_tests Sage.NA.AT_AU.Console/tests/bin/Debug Sage.NA.AT_AU.Console.Tests.dll
 
 # The update example runs the library's jobs end to end against the stand-ins.
-if (cd 006_SageNAATAUUtil/example/bin/Debug && timeout 600 mono SAU.Example.exe) | tee /tmp/sau-example.out | grep -q "^EXAMPLE OK"; then
+if (cd Sage.NA.AT_AU.Util/example/bin/Debug && timeout 600 mono SAU.Example.exe) | tee /tmp/sau-example.out | grep -q "^EXAMPLE OK"; then
 	passed=$((passed + 1))
 else
 	failed=$((failed + 1)); cat /tmp/sau-example.out

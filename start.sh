@@ -10,9 +10,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 program=${1:-}; shift || true
 case "$program" in
-	conv2013) project=001_Convdb/src/Convdb.vbproj; dir=001_Convdb/src/bin/Debug; exe=conv2013.exe ;;
-	createtables) project=002_createtables/src/createtables.vbproj; dir=002_createtables/src/bin/Debug; exe=createtables.exe ;;
-	example) project=006_SageNAATAUUtil/example/Example.csproj; dir=006_SageNAATAUUtil/example/bin/Debug; exe=SAU.Example.exe ;;
+	conv2013) project=Conv_db/src/Convdb.vbproj; dir=Conv_db/src/bin/Debug; exe=conv2013.exe ;;
+	createtables) project=createtables/src/createtables.vbproj; dir=createtables/src/bin/Debug; exe=createtables.exe ;;
+	example) project=Sage.NA.AT_AU.Util/example/Example.csproj; dir=Sage.NA.AT_AU.Util/example/bin/Debug; exe=SAU.Example.exe ;;
 	*) echo "usage: bash start.sh conv2013|createtables|example [switches]" >&2; exit 2 ;;
 esac
 dotnet build "$project" -nologo -v q -clp:ErrorsOnly
