@@ -92,8 +92,7 @@ namespace Sage.NA.AT_AU.Console
                     return parts[1];
                 }
                 int exeEnd = command.IndexOf(".exe", StringComparison.OrdinalIgnoreCase);
-                string browserPath = exeEnd >= 0 ? command.Substring(0, exeEnd + 4) : command.Trim();
-                return browserPath;
+                return exeEnd >= 0 ? command.Substring(0, exeEnd + 4) : command.Trim();
             }
         }
 
