@@ -290,22 +290,14 @@ Partial Friend Class Form1
             ' followed by a semicolon.
             If LCase(Mid(gsConnectString.Value, InStr(gsConnectString.Value, "UID=") + 4, 3)) <> "sa;" Then
                 MsgBox("You must login as sa to run Database Utilities against Sage Millennium SQL Server")
-                retcode = SQLDisconnect(ghdbc)
-                retcode = SQLFreeConnect(ghdbc)
-                retcode = SQLDisconnect(ghdbc2)
-                retcode = SQLFreeConnect(ghdbc2)
-                retcode = SQLFreeEnv(ghenv)
+                CloseDatabaseConnection()
                 Exit Sub
             End If
         Else
             ' The eight characters after "UID=" must be "MILLORA;", in any case.
             If UCase(Mid(gsConnectString.Value, InStr(gsConnectString.Value, "UID=") + 4, 8)) <> "MILLORA;" Then
                 MsgBox("You must login as MILLORA to run Database Utilities against Sage Millennium Oracle")
-                retcode = SQLDisconnect(ghdbc)
-                retcode = SQLFreeConnect(ghdbc)
-                retcode = SQLDisconnect(ghdbc2)
-                retcode = SQLFreeConnect(ghdbc2)
-                retcode = SQLFreeEnv(ghenv)
+                CloseDatabaseConnection()
                 Exit Sub
             End If
         End If

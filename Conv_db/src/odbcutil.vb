@@ -377,6 +377,19 @@ Module odbcutil
 	End Sub
 	
 	''' <summary>
+	''' Undoes InitializeDatabaseConnection: both connections are disconnected and freed, then the
+	''' environment.
+	''' </summary>
+	Public Sub CloseDatabaseConnection()
+		Dim retcode As Short
+		retcode = SQLDisconnect(ghdbc)
+		retcode = SQLFreeConnect(ghdbc)
+		retcode = SQLDisconnect(ghdbc2)
+		retcode = SQLFreeConnect(ghdbc2)
+		retcode = SQLFreeEnv(ghenv)
+	End Sub
+	
+	''' <summary>
 	''' The parameter shadows the module-level ghdbc, so the handle passed in is used, not the
 	''' global one.
 	''' </summary>

@@ -95,9 +95,7 @@ Partial Class Form1
 			' sa followed by a semicolon passes.
 			If LCase(Mid(gsConnectString.Value, InStr(gsConnectString.Value, "UID=") + 4, 3)) <> "sa;" Then
 				MsgBox("You must login as sa to run Database Utilities against Harborline Donor SQL Server")
-				closecode = SQLDisconnect(ghdbc)
-				closecode = SQLFreeConnect(ghdbc)
-				closecode = SQLFreeEnv(ghenv)
+				CloseDatabaseConnection()
 				Exit Sub
 			End If
 		Else
@@ -105,9 +103,7 @@ Partial Class Form1
 			' semicolon.
 			If UCase(Mid(gsConnectString.Value, InStr(gsConnectString.Value, "UID=") + 4, 8)) <> "MILLORA;" Then
 				MsgBox("You must login as MILLORA to run Database Utilities against Harborline Donor Oracle")
-				closecode = SQLDisconnect(ghdbc)
-				closecode = SQLFreeConnect(ghdbc)
-				closecode = SQLFreeEnv(ghenv)
+				CloseDatabaseConnection()
 				Exit Sub
 			End If
 		End If
