@@ -1061,12 +1061,13 @@ Module datafix
                         'Error
                         DescribeError(ghdbc, ghstmt)
                     End If
-                    ' The "9.00." and "10.00." markers are the SQL Server 2005 and 2008 version
-                    ' numbers. Any other version text falls through to "2000".
+                    ' "9.00." is the SQL Server 2005 version number; a version number of 10 or more,
+                    ' after the " - " that follows the product name, is 2008 or later. Any other
+                    ' version text falls through to "2000".
                     If InStr(Trim(StripNullStrings(mydata.Value)), "9.00.") > 0 Then
                         get_sql_version = "2005"
                     Else
-                        If InStr(Trim(StripNullStrings(mydata.Value)), "10.00.") > 0 Then
+                        If Val(Mid(Trim(StripNullStrings(mydata.Value)), InStr(Trim(StripNullStrings(mydata.Value)), " - ") + 3)) >= 10 Then
                             get_sql_version = "2008"
                         Else
                             get_sql_version = "2000"

@@ -71,7 +71,8 @@ namespace Sage.NA.AT_AU.Util
                 {
                     if (proc.Id == Process.GetCurrentProcess().Id) continue;
                     Process proc2 = Process.GetProcessById(proc.Id);
-                    proc2.CloseMainWindow();
+                    if (!proc2.CloseMainWindow() || !proc2.WaitForExit(30000))
+                        proc2.Kill();
                     proc2.WaitForExit();
                 }
             }

@@ -224,6 +224,27 @@ namespace Sage.NA.AT_AU.Util.Tests
         }
 
         [Fact]
+        public void ShutDownConsole_EndsAConsoleThatIgnoresTheCloseRequest()
+        {
+            // the self-update from the tray or the service, while a console of that name runs and does not close
+            var console = Path.Combine(stage.Work, "Sage.NA.AT_AU.Console");
+            File.Copy("/bin/bash", console);
+            var start = new ProcessStartInfo(console, "-c \"trap '' TERM; read\"") { UseShellExecute = false, RedirectStandardInput = true };
+            using (var p = Process.Start(start))
+            {
+                try
+                {
+                    Assert.True(System.Threading.Tasks.Task.Run(() => ClientManager.ShutDownConsole()).Wait(60000));
+                    Assert.True(p.HasExited);
+                }
+                finally
+                {
+                    if (!p.HasExited) p.Kill();
+                }
+            }
+        }
+
+        [Fact]
         public void CleanUpRunningProcesses_FailsOnlyWhenARunningProductCannotBeClosed()
         {
             var running = new[] { Process.GetCurrentProcess().ProcessName };

@@ -8,7 +8,7 @@ Partial Module Profiles
 	''' </summary>
 	Public Function nationality_create(ByRef ctype_Renamed As Short) As Short
 		
-		' The statement text is built only when ctype_Renamed is 0.
+		' The statement is built and run only when ctype_Renamed is 0.
 		If ctype_Renamed = 0 Then
 			
 			cmd = ""
@@ -93,7 +93,6 @@ Partial Module Profiles
 			cmd = cmd & str_tablespdata
 			
 			
-		End If
 		
         ' Len(cmd) passes the length of the whole statement in characters.
         retcode = ODBC32.SQLExecDirect(ghstmt, cmd, Len(cmd))
@@ -106,6 +105,7 @@ Partial Module Profiles
             ' handle.
             retcode = ODBC32.SQLFreeStmt(ghstmt, ODBC32.SQL_CLOSE)
         End If
+		End If
 		
 	End Function
 	

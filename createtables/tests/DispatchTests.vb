@@ -42,4 +42,18 @@ Public Class DispatchTests
 			f.Close()
 		End Try
 	End Sub
+
+	<Fact>
+	Public Sub NationalityIsBuiltAndSentOnlyForTypeZero()
+		ghstmt = 0
+		cmd = "select 1"
+		retcode = 0
+		nationality_create(1)
+		' Nothing was sent: a send on the unconnected handle returns SQL_INVALID_HANDLE.
+		Assert.Equal(0, retcode)
+		Assert.Equal("select 1", cmd)
+		nationality_create(0)
+		Assert.NotEqual(0, retcode)
+		Assert.StartsWith("create table nationality(", cmd)
+	End Sub
 End Class
